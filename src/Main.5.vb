@@ -53,6 +53,12 @@ Partial Public Class Main
     Dim clearedScreenBefore As Boolean = False
     Public ProdVer As String = "0.0.0.0"
     Dim DebugMode As Boolean = False
+    Dim portOpenCount As Integer = 0
+    Dim serNumber As String = ""
+    Public timeToDisplay As String = ""
+    Dim DropDownItem1 As ToolStripMenuItem
+    Dim TextBoxToAdd As TextBox
+    Dim TextBoxLabelToAdd As Label
 
     ' ************************** Process Receive Text Variables *************
     '***********************************************************************
@@ -273,7 +279,7 @@ Partial Public Class Main
         Calibrate_Click(sender, e)
     End Sub
 
-    Private Sub ClearScreen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ClearScreen_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ClearScreen.Click
         ListView1.Items.Clear()
         ListView2.Items.Clear()
 
@@ -301,7 +307,7 @@ Partial Public Class Main
 
 
     End Sub
-    Private Sub Logging_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Logging_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Logging.Click
 
         ' A sender equal to the string "Nothing" forces "log -off". On that path loggingIsOn is
         ' left as it was.
@@ -341,7 +347,7 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub CalRecordToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CalRecordToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CalRecordToolStripMenuItem.Click
         If TestMantaConnected(True) Then
             ' Setting viewingFiles makes WriteFile show cal.log in the viewer rather than only
             ' saving it.
@@ -352,7 +358,7 @@ Partial Public Class Main
             viewingFiles = True
         End If
     End Sub
-    Private Sub CopyPDAFilesToPC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CopyPDAFilesToPC_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CopyPDAFilesToPC.Click
 
         Try
             ' OpenSubKey returns Nothing when the key is missing. The loop then throws, and the
@@ -378,7 +384,7 @@ Partial Public Class Main
         End Try
     End Sub
 
-    Private Sub TurnCirculatorOn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub TurnCirculatorOn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TurnCirculatorOn.Click
         Try
             If circulatorIsOn Then
                 commandsToExecute = "circ -off"
@@ -396,7 +402,7 @@ Partial Public Class Main
         End Try
     End Sub
 
-    Private Sub SetMantaTimeToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SetMantaTimeToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetMantaTimeToolStripMenuItem.Click
 
         If TestMantaConnected(True) Then
             Try
@@ -426,7 +432,7 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub ScrollInterval_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ScrollInterval_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScrollInterval1.Click, ScrollInterval2.Click, ScrollInterval5.Click, ScrollInterval10.Click, ScrollInterval15.Click, ScrollInterval30.Click, ScrollInterval60.Click
         Dim newInterval As System.Windows.Forms.ToolStripMenuItem = DirectCast(sender, System.Windows.Forms.ToolStripMenuItem)
         Try
             ' The menu text must be a number followed by a space, e.g. "10 seconds" gives 10. Text
@@ -448,12 +454,12 @@ Partial Public Class Main
         TurnOnScrolling()
     End Sub
 
-    Private Sub CustomScroll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CustomScroll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CustomScroll.Click
         ' Clearing on click lets a fresh number be typed without the " seconds" suffix.
         CustomScroll.Text = ""
     End Sub
 
-    Private Sub CustomScroll_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub CustomScroll_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles CustomScroll.KeyUp
         If e.KeyValue = Keys.Enter Then
             ' Text already ending in "sec" is not parsed again. Entering "5" stores 5 and shows "5
             ' seconds".
@@ -484,7 +490,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub LoggingIntervalToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub LoggingIntervalToolStripMenuItem_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LoggingIntervalToolStripMenuItem.Click
         LoggingSetup.LogFile = logFileName
         LoggingSetup.Interval = loggingInterval
         If ProceedWithLoggingChange() Then
@@ -510,7 +516,7 @@ Partial Public Class Main
     End Sub
 
 
-    Private Sub ScrollIntervalToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ScrollIntervalToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScrollIntervalToolStripMenuItem.Click
         ScrollSetup.Interval = savedSettings.ScrollInterval.ToString()
         If ScrollSetup.ShowDialog() = Windows.Forms.DialogResult.OK Then
             savedSettings.ScrollInterval = Convert.ToUInt16(ScrollSetup.Interval)
@@ -520,14 +526,14 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub Manta2VersionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Manta2VersionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Manta2VersionToolStripMenuItem.Click
         If TestMantaConnected(True) Then
             VersionForm.ShowDialog()
         End If
     End Sub
 
 
-    Private Sub MenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem5.Click
         If CaptureForm.ShowDialog() = Windows.Forms.DialogResult.OK Then
         End If
     End Sub
@@ -560,7 +566,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub ToolStripMenuItem1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ToolStripMenuItem1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ToolStripMenuItem1.Click
         customParamFormShowing = True
         If CustomParameter.ShowDialog() = Windows.Forms.DialogResult.OK Then
             commandsToExecute = "customparam " & CustomParameter.paramName & " " & CustomParameter.paramEquation & "|scroll -on"
@@ -574,7 +580,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub DeleteACustomParameterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DeleteACustomParameterToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DeleteACustomParameterToolStripMenuItem.Click
         customParamFormShowing = True
         If DelCustomParameter.ShowDialog() = Windows.Forms.DialogResult.OK Then
             commandsToExecute = "delcustomparam " & DelCustomParameter.paramName & "|scroll -on"
@@ -586,7 +592,7 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub ControlSoftwareVersionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ControlSoftwareVersionToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ControlSoftwareVersionToolStripMenuItem.Click
         AboutBox1.ShowDialog()
     End Sub
 
@@ -615,11 +621,11 @@ Partial Public Class Main
     End Function
 
 
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         DiscoveryForm.Show()
         DiscoveryForm.Focus()
     End Sub
-    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
         ' The button text is the state: text containing "for" starts the search. Rewording the
         ' label changes which branch runs.
         If Button2.Text.Contains("for") Then
@@ -637,14 +643,14 @@ Partial Public Class Main
     End Sub
 
 
-    Private Sub Restart2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub Restart2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Restart2.Click
         ' Settings are saved before the restart script runs and this form closes.
         savedSettings.SaveSettings()
         Shell("restart.bat", AppWinStyle.MinimizedFocus)
         Me.Close()
     End Sub
 
-    Private Sub ListView1_ColumnWidthChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnWidthChangedEventArgs)
+    Private Sub ListView1_ColumnWidthChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnWidthChangedEventArgs) Handles ListView1.ColumnWidthChanged
         Dim ct As Integer = 0
         For Each column As ColumnHeader In ListView1.Columns
             ' ListView2 must have at least as many columns as ListView1, or this indexing throws.
@@ -653,7 +659,7 @@ Partial Public Class Main
         Next
     End Sub
 
-    Private Sub SetupToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SetupToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetupToolStripMenuItem.Click
         Try
             NewMantaSetup.ShowDialog()
         Catch ex As Exception
@@ -692,7 +698,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub DebugToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub DebugToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DebugToolStripMenuItem.Click
         ' Nothing shown here turns this off again, so file logging stays on for the rest of the
         ' run.
         DebugMode = True

@@ -18,7 +18,7 @@ Partial Public Class Main
     Inherits System.Windows.Forms.Form
 
 
-    Private Sub SetBPToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub SetBPToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetBPToolStripMenuItem.Click
         Dim NotUsed As Boolean
         NotUsed = TestMantaConnected(True)
         If NotUsed = True Then
@@ -45,7 +45,7 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub GraphingToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub GraphingToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles GraphingToolStripMenuItem.Click
         If TestMantaConnected(True) = True Then
             Try
                 If Graphs.IsGraphInitialized Then
@@ -57,7 +57,7 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub CommandPromptToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub CommandPromptToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CommandPromptToolStripMenuItem.Click
         Try
             commandPromptShowing = True
             TurnOffScrolling()
@@ -69,7 +69,7 @@ Partial Public Class Main
         End Try
     End Sub
 
-    Private Sub TakeaSnapshot_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+    Private Sub TakeaSnapshot_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TakeaSnapshot.Click, TakeaSnapshotWithAnnotate.Click
         Dim notUsed As Boolean
         notUsed = TestMantaConnected(True)
         If notUsed = True Then
@@ -108,7 +108,7 @@ Partial Public Class Main
         End Try
     End Sub
 
-    Private Sub RunWiper_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub RunWiper_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles WipeOneCycle.Click
         If TestMantaConnected(True) = True Then
             Try
                 SendSerialData("wipe")
@@ -268,7 +268,7 @@ Partial Public Class Main
         End Try
     End Sub
 
-    Private Sub comTimeoutHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub comTimeoutHandler(ByVal sender As Object, ByVal e As EventArgs) Handles comTimeoutTimer.Tick
         comTimeoutTimer.Stop()
 
         myListener.WriteLine("comtimeout")
@@ -297,7 +297,7 @@ Partial Public Class Main
         Return CInt(mantaPort.IsOpen Or usingBT)
     End Function
 
-    Private Sub halfsecondTimerHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub halfsecondTimerHandler(ByVal sender As Object, ByVal e As EventArgs) Handles halfsecondTimer.Tick
         ' One step is sent and removed per tick, so "A|B|C" takes three ticks. The last step has
         ' no pipe, so it also hides the message box, clears the queue and sets restartNextTime.
         If settingSNs Then
@@ -325,7 +325,7 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub keepAliveTimerHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub keepAliveTimerHandler(ByVal sender As Object, ByVal e As EventArgs) Handles keepAliveTimer.Tick
         Try
             If enableCTTimer = False Then
                 keepAliveTimer.Stop()
@@ -402,7 +402,7 @@ Partial Public Class Main
         End Try
     End Sub
 
-    Private Sub initTimeoutHandler(ByVal sender As Object, ByVal e As EventArgs)
+    Private Sub initTimeoutHandler(ByVal sender As Object, ByVal e As EventArgs) Handles initTimeoutTimer.Tick
         Try
 
             Dim tempKey As Microsoft.Win32.RegistryKey
@@ -714,7 +714,7 @@ Partial Public Class Main
     End Sub
 
 
-    Private Sub DataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs)
+    Private Sub DataReceived(ByVal sender As Object, ByVal e As System.IO.Ports.SerialDataReceivedEventArgs) Handles mantaPort.DataReceived
 
         Try
             Dim result As IAsyncResult

@@ -117,7 +117,7 @@ Public Class NewMantaLog
 
             filedetailsArray(2) = "log"
             ' Date is month-day-two-digit-year with no zero padding.
-            Dim temp As String() = {Month(Now).ToString, "-", Day(Now).ToString, "-", Year(Now).ToString.Substring(2)}
+            Dim temp As String() = {Month(Now).ToString, "-", DateAndTime.Day(Now).ToString, "-", Year(Now).ToString.Substring(2)}
             filedetailsArray(3) = String.Concat(temp)
 
             filedetCloneartista = New ListViewItem(filedetailsArray)

@@ -686,36 +686,36 @@ Public Class NewMantaSetup
     End Sub
 
     Private Sub Button14_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button14.Click
-        CalibrateSubFormHelp.myLabel = "Help 1 - When you connect to a multiprobe (Manta or Trimeter) with the Manta Manager, you can produce the Checkout Sheet by typing ctrl-alt-s.  The Checkout Sheet is a worksheet in the Checkout Record (CR), which is actually an Excel file that is stored on the network in the same folder as all the other CR's.  The CR has worksheets called Checkout Sheet, Sensor Pic, Cal Log, Log File, Packing Pic, and Maintenance Record.  The CR autofills the date in the title of this Checkout Sheet and once you type the multiprobe's serial number into the gray box at left, names the Excel file with the last four digits of the multiprobe's serial number. "
-        CalibrateSubFormHelp.ShowDialog()
+        CustomParameterHelp.myLabel = "Help 1 - When you connect to a multiprobe (Manta or Trimeter) with the Manta Manager, you can produce the Checkout Sheet by typing ctrl-alt-s.  The Checkout Sheet is a worksheet in the Checkout Record (CR), which is actually an Excel file that is stored on the network in the same folder as all the other CR's.  The CR has worksheets called Checkout Sheet, Sensor Pic, Cal Log, Log File, Packing Pic, and Maintenance Record.  The CR autofills the date in the title of this Checkout Sheet and once you type the multiprobe's serial number into the gray box at left, names the Excel file with the last four digits of the multiprobe's serial number. "
+        CustomParameterHelp.ShowDialog()
     End Sub
 
     Private Sub Button13_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button13.Click
-        CalibrateSubFormHelp.myLabel = "Help 2 - After you have typed in the instrument's serial number, click the Sensor Photo button.  A pop-up screen will show you what the PC's Webcam sees.  When you have positioned the multiprobe and Webcam so that all sensors are clearly identifiable (including ORP), click the pop-up screen's Close button to save the photo to the Checkout Record's Sensor Pic tab.  If you want to take a better picture, click the Sensor Photo button again and take the better picture - it will replace the old picture.  Whe you're happy with the picture, place the multiprobe in the tap-water bath.  Then type the requested information into the nine gray boxes below.  The CR autofills the multiprobe software version."
-        CalibrateSubFormHelp.ShowDialog()
+        CustomParameterHelp.myLabel = "Help 2 - After you have typed in the instrument's serial number, click the Sensor Photo button.  A pop-up screen will show you what the PC's Webcam sees.  When you have positioned the multiprobe and Webcam so that all sensors are clearly identifiable (including ORP), click the pop-up screen's Close button to save the photo to the Checkout Record's Sensor Pic tab.  If you want to take a better picture, click the Sensor Photo button again and take the better picture - it will replace the old picture.  Whe you're happy with the picture, place the multiprobe in the tap-water bath.  Then type the requested information into the nine gray boxes below.  The CR autofills the multiprobe software version."
+        CustomParameterHelp.ShowDialog()
 
 
     End Sub
 
     Private Sub Button7_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
-        CalibrateSubFormHelp.myLabel = "Help 3 - After you fill in the nine boxes immediately above , click the Sensors and Parameter List button to produce the traditional S&P List as a pop-up screen.  Check all the boxes for the desired parameters as usual - note that you are now telling the multiprobe for the first time exactly what sensors it is equipped with, so be thorough and accurate.  When you click the Close button on the S&P List screen, the program will create boxes (below) for you to type in the serial numbers of any serialized sensors (depth, DO, turb, fluorometers, TDG, and PAR) that you activated in the S&P List."
-        CalibrateSubFormHelp.ShowDialog()
+        CustomParameterHelp.myLabel = "Help 3 - After you fill in the nine boxes immediately above , click the Sensors and Parameter List button to produce the traditional S&P List as a pop-up screen.  Check all the boxes for the desired parameters as usual - note that you are now telling the multiprobe for the first time exactly what sensors it is equipped with, so be thorough and accurate.  When you click the Close button on the S&P List screen, the program will create boxes (below) for you to type in the serial numbers of any serialized sensors (depth, DO, turb, fluorometers, TDG, and PAR) that you activated in the S&P List."
+        CustomParameterHelp.ShowDialog()
     End Sub
 
     Private Sub Button5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button5.Click
-        CalibrateSubFormHelp.myLabel = "Help 4 - After you fill in all of the sensor serial numbers (gray boxes above), you'll move on to the tap-water test.  Note that the Checkout Record (CR) has assigned board ID numbers to all the boards in the multiprobe, in the form of the board's Lot Number plus the last four digits of the multiprobe's serial number (i.e. Sequence Number) appended, to get LOT#SEQ.  When you have given the multiprobe plenty of time to stabilize in the tap-water bath, all of the colored boxes should be green.  If not, fix the problem so that all of the boxes are green.  If so, click the Save When All Boxes Are Green button to record all of the information in the Checkout Sheet so far, and close the session so that you can move on to calibration and the overnight logging test."
-        CalibrateSubFormHelp.ShowDialog()
+        CustomParameterHelp.myLabel = "Help 4 - After you fill in all of the sensor serial numbers (gray boxes above), you'll move on to the tap-water test.  Note that the Checkout Record (CR) has assigned board ID numbers to all the boards in the multiprobe, in the form of the board's Lot Number plus the last four digits of the multiprobe's serial number (i.e. Sequence Number) appended, to get LOT#SEQ.  When you have given the multiprobe plenty of time to stabilize in the tap-water bath, all of the colored boxes should be green.  If not, fix the problem so that all of the boxes are green.  If so, click the Save When All Boxes Are Green button to record all of the information in the Checkout Sheet so far, and close the session so that you can move on to calibration and the overnight logging test."
+        CustomParameterHelp.ShowDialog()
     End Sub
 
     Private Sub Button9_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button9.Click
-        CalibrateSubFormHelp.myLabel = "Help 5 - After the multiprobe has completed calibration and the overnight logging test and has been reconnected to the Manta Manager, reopened its Checkout Record CR) by typing ctrl-alt-s.  Click the Save Log & Cal Files button to save those two files to their respective tabs in the CR.  Chedck the log file for proper readings.  If you find a problem and must repeat the tank log, you can repeat this process to have the CR store the new log file in place of the old log file.  Once you're happy with the log file, close the CR and send the multiprobe to the proper salesperson for the sales check. "
-        CalibrateSubFormHelp.ShowDialog()
+        CustomParameterHelp.myLabel = "Help 5 - After the multiprobe has completed calibration and the overnight logging test and has been reconnected to the Manta Manager, reopened its Checkout Record CR) by typing ctrl-alt-s.  Click the Save Log & Cal Files button to save those two files to their respective tabs in the CR.  Chedck the log file for proper readings.  If you find a problem and must repeat the tank log, you can repeat this process to have the CR store the new log file in place of the old log file.  Once you're happy with the log file, close the CR and send the multiprobe to the proper salesperson for the sales check. "
+        CustomParameterHelp.ShowDialog()
 
     End Sub
 
     Private Sub Button10_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button10.Click
-        CalibrateSubFormHelp.myLabel = "Help 6 - When the salesperson has finished the sales check and there are no problems, he/she types in his name or initials and the date the order will be shipped on (presumably, that same day).  Note that anyone can type a comment(s) into the comment box at any time.  Click the Save All and Close button to finsih out the Checkout Record (CR).  If you ever wish to change the comment box or update the shipped date, reopen the CR, change what you want to change, and click the Save All and Close button."
-        CalibrateSubFormHelp.ShowDialog()
+        CustomParameterHelp.myLabel = "Help 6 - When the salesperson has finished the sales check and there are no problems, he/she types in his name or initials and the date the order will be shipped on (presumably, that same day).  Note that anyone can type a comment(s) into the comment box at any time.  Click the Save All and Close button to finsih out the Checkout Record (CR).  If you ever wish to change the comment box or update the shipped date, reopen the CR, change what you want to change, and click the Save All and Close button."
+        CustomParameterHelp.ShowDialog()
 
     End Sub
 

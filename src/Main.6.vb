@@ -1,0 +1,57 @@
+Imports System.Threading
+
+Partial Public Class Main
+    Inherits System.Windows.Forms.Form
+
+    Sub TurnOnScrolling()
+        commandsToExecute = "scroll -on -t " & savedSettings.ScrollInterval.ToString
+        SendSerialData(commandsToExecute)
+    End Sub
+
+    Sub TurnOffScrolling()
+        commandsToExecute = "scroll -off"
+        SendSerialData(commandsToExecute)
+    End Sub
+
+    Sub InitMainListViews()
+        ListView1.Clear()
+        ListView2.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' A comma-separated reading becomes a new row of ListView1 and the only row of ListView2.
+    ''' </summary>
+    Sub AddToMainListViewItem(ByVal row As String)
+        Dim fields() As String = row.Split(DATADELIMITER)
+        ListView1.Items.Add(New ListViewItem(fields)).EnsureVisible()
+        ListView2.Items.Clear()
+        ListView2.Items.Add(New ListViewItem(fields))
+    End Sub
+
+    Private Sub Main_FormClosing(ByVal sender As Object, ByVal e As FormClosingEventArgs) Handles Me.FormClosing
+        FormClosingBool = True
+        savedSettings.Port = currentPort
+        savedSettings.SaveSettings()
+    End Sub
+
+    ''' <summary>
+    ''' Mono's SerialPort never raises DataReceived, so there a background thread calls the
+    ''' handler while bytes wait on the port.
+    ''' </summary>
+    Private Sub StartSerialPolling(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        If Type.GetType("Mono.Runtime") Is Nothing Then Exit Sub
+        Dim poller As New Thread(AddressOf PollSerialPort)
+        poller.IsBackground = True
+        poller.Start()
+    End Sub
+
+    Private Sub PollSerialPort()
+        Do While Not FormClosingBool
+            Try
+                If mantaPort.IsOpen AndAlso mantaPort.BytesToRead > 0 Then DataReceived(mantaPort, Nothing)
+            Catch
+            End Try
+            Thread.Sleep(50)
+        Loop
+    End Sub
+End Class
