@@ -3,6 +3,15 @@ Imports System.Threading
 Partial Public Class Main
     Inherits System.Windows.Forms.Form
 
+    ''' <summary>
+    ''' Kept out of Main_Load: where System.Deployment has no ApplicationDeployment (Mono), the
+    ''' type fails to load when this method is compiled, and Main_Load's Catch uses its fixed version.
+    ''' </summary>
+    <Runtime.CompilerServices.MethodImpl(Runtime.CompilerServices.MethodImplOptions.NoInlining)>
+    Private Function DeployedVersion() As Version
+        Return System.Deployment.Application.ApplicationDeployment.CurrentDeployment.CurrentVersion
+    End Function
+
     Sub TurnOnScrolling()
         commandsToExecute = "scroll -on -t " & savedSettings.ScrollInterval.ToString
         SendSerialData(commandsToExecute)

@@ -124,7 +124,7 @@ Partial Public Class Main
             ' CurrentDeployment throws when the program was not installed through ClickOnce, and
             ' the Catch then uses a fixed version. Main_Paint splits ProdVer on dots and reads two
             ' parts, so it must contain at least one dot.
-            Dim tmpversion As Version = System.Deployment.Application.ApplicationDeployment.CurrentDeployment.CurrentVersion
+            Dim tmpversion As Version = DeployedVersion()
             Dim sInfo As String = String.Format("{0}", tmpversion)
             ProdVer = sInfo
         Catch
