@@ -7,7 +7,7 @@
 set -e
 cd "$(dirname "$0")/.."
 ROOT=$PWD
-DIR=/tmp/manta
+DIR=${MANTA_DIR:-/tmp/manta}
 INST=$ROOT/stubs/Instrument/bin/Debug/net48/Instrument.exe
 mkdir -p stubs/bin "$DIR"
 gcc -shared -fPIC -o stubs/bin/ptyioctl.so stubs/ptyioctl.c -ldl

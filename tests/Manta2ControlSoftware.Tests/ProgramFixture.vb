@@ -11,7 +11,7 @@ Imports Xunit
 Public Class ProgramFixture
     Implements IDisposable
 
-    Public Const Folder As String = "/tmp/manta-tests"
+    Public Shared ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "manta-tests-" & Process.GetCurrentProcess().Id)
     Public ReadOnly Instrument As InstrumentStandIn.Instrument
     Private ReadOnly socat As Process
 
