@@ -362,6 +362,7 @@ Partial Public Class Main
                 Next
                 If mantaInitialized = True Then
                     mantaPort.Close()
+                    initTimeoutTimer.Start()
                     mantaInitialized = False
                     TestMantaConnected(True)
                 Else

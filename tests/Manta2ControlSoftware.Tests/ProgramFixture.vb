@@ -13,6 +13,8 @@ Public Class ProgramFixture
 
     Public Shared ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "manta-tests-" & Process.GetCurrentProcess().Id)
     Public ReadOnly Instrument As InstrumentStandIn.Instrument
+    ''' <summary>Every command the stand-in received, one "< command" line each.</summary>
+    Public ReadOnly Received As New StringWriter
     Private ReadOnly socat As Process
 
     Public Sub New()
@@ -23,10 +25,16 @@ Public Class ProgramFixture
         Ui.WaitFor(Function() File.Exists(Folder & "/COM7"), 5)
         InstrumentStandIn.Instrument.Register(Folder & "/COM7")
         Instrument = New InstrumentStandIn.Instrument(Folder & "/INST")
+        Console.SetOut(TextWriter.Synchronized(Received))
+        Instrument.Echo = True
         Instrument.Start()
         Ui.Run(Sub() Ui.Forms.Main.Show())
         Assert.True(Ui.WaitFor(Function() Ui.Forms.Main.ToolStripStatusLabel1.Text = "Connected on " AndAlso Ui.Forms.Main.commandsToExecute = "", 60), "the program did not connect")
     End Sub
+
+    Public Function ReceivedSince(ByVal mark As Integer) As String
+        Return Received.ToString().Substring(mark)
+    End Function
 
     Public Sub Dispose() Implements IDisposable.Dispose
         Ui.Run(Sub() Ui.Forms.Main.Close())
