@@ -22,12 +22,6 @@ Public Class Min_Max_Setup
     Inherits System.Windows.Forms.Form
 End Class
 
-Public Class DiscoveryForm
-    Inherits System.Windows.Forms.Form
-    Public Sub btwrite(ByVal text As String)
-    End Sub
-End Class
-
 Public Class DebugScrolling
     Inherits System.Windows.Forms.Form
     Public Sub UpdateText(ByVal text As String)
