@@ -63,4 +63,75 @@ Partial Public Class Main
             Thread.Sleep(50)
         Loop
     End Sub
+
+    ''' <summary>
+    ''' Shows SensorInfo. On OK the checked parameters are written to the instrument in the list's
+    ''' order, with spaces in their names turned back into underscores, and the new set is read
+    ''' back. Cancel rebuilds the list from the set last read, so nothing changes.
+    ''' </summary>
+    Public Sub SensorInfoToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs) Handles SensorInfoToolStripMenuItem.Click
+        If TestMantaConnected(True) Then
+            Try
+                sensorInfoFormShowing = True
+                If SensorInfo.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                    Dim paramNames As String = ""
+                    For Each item As ListViewItem In SensorInfo.ListView1.Items
+                        If item.Checked Then
+                            paramNames &= " " & item.Text.Replace(" ", "_")
+                        End If
+                    Next
+                    commandsToExecute = "scroll -off|p -del -all|writeparameters" & paramNames & "|wconfig|p -l|si|p|hdr|scroll -on -t " & savedSettings.ScrollInterval.ToString
+                    SendSerialData(commandsToExecute.Substring(0, commandsToExecute.IndexOf("|")))
+                Else
+                    SensorInfo.InitInfoList()
+                    SensorInfo.AddToInfoList()
+                End If
+                sensorInfoFormShowing = False
+            Catch ex As Exception
+                sensorInfoFormShowing = False
+                Me.HandleError(Me.Name, ex, LOGASEVENT)
+            End Try
+        End If
+    End Sub
+
+    Sub InitCalibrateMenu()
+        SensorsToolStripMenuItem1.DropDownItems.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' One "p -l" line, e.g. "pH units,2,PH,1", becomes an item named for its parameter.
+    ''' </summary>
+    Sub AddToCalibrateMenu(ByVal line As String)
+        Dim calibrateItem As New ToolStripMenuItem
+        calibrateItem.Text = line.Split(DATADELIMITER)(0).Trim()
+        AddHandler calibrateItem.Click, AddressOf Calibrate_Click
+        SensorsToolStripMenuItem1.DropDownItems.Add(calibrateItem)
+    End Sub
+
+    ''' <summary>
+    ''' Runs the instrument's calibration dialogue for the parameter the clicked item names, in
+    ''' CalibrateSubForm. updateTextBox hands the dialogue to that form only while the queue is
+    ''' empty, so the calibrate command goes out once the "scroll -off" step has been answered;
+    ''' sent together, both replies could arrive in one chunk that ExecuteAsyncCommands takes whole.
+    ''' </summary>
+    Sub Calibrate_Click(ByVal sender As Object, ByVal e As EventArgs)
+        If TestMantaConnected(True) Then
+            Try
+                TurnOffScrolling()
+                Do While commandsToExecute.Length > 0
+                    Application.DoEvents()
+                    Thread.Sleep(10)
+                Loop
+                ' Set after the send, which the flag would otherwise map (a "z" becomes "reset").
+                SendSerialData("calibrate " & sender.ToString().Replace(" ", "_"))
+                calibrationFormShowing = True
+                CalibrateSubForm.ShowDialog()
+                calibrationFormShowing = False
+                TurnOnScrolling()
+            Catch ex As Exception
+                calibrationFormShowing = False
+                Me.HandleError(Me.Name, ex, LOGASEVENT)
+            End Try
+        End If
+    End Sub
 End Class

@@ -1,15 +1,4 @@
 ' Placeholders so the program builds; each issue replaces its own entries with the real window.
-Public Class CalibrateSubForm
-    Inherits System.Windows.Forms.Form
-    Public successfulYet As Boolean
-    Public Sub SetTextBox(ByVal text As String)
-    End Sub
-    Public Sub SetButtons(ByVal line As String)
-    End Sub
-    Public Sub AddValueToGraph(ByVal value As Single)
-    End Sub
-End Class
-
 Public Class SetBP
     Inherits System.Windows.Forms.Form
     Public bpExpected As Boolean
@@ -87,16 +76,8 @@ Partial Public Class Main
     Function ProceedWithLoggingChange() As Boolean
         Return True
     End Function
-    Sub Calibrate_Click(ByVal sender As Object, ByVal e As EventArgs)
-    End Sub
     Sub showFileForm()
     End Sub
-    Public Sub SensorInfoToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
-    End Sub
     Sub WriteToCaptureFile(ByVal line As String)
-    End Sub
-    Sub InitCalibrateMenu()
-    End Sub
-    Sub AddToCalibrateMenu(ByVal line As String)
     End Sub
 End Class
