@@ -30,8 +30,8 @@ Partial Public Class Main
     Sub updateTextBox()
         Try
             Dim gotGraphData As Boolean = False
-            ' Both timers stop while input is handled. keepAliveTimer starts again only at the end
-            ' of the normal path.
+            ' Both timers stop while input is handled. keepAliveTimer starts again at the end of
+            ' the normal path, and after each debug-scroll reply, whose next step it sends.
             comTimeoutTimer.Stop()
             keepAliveTimer.Stop()
             clearScreenTimeout = False
@@ -298,6 +298,7 @@ Partial Public Class Main
                                     gotResponseFromDebug = True
                                     ReceivedString = ""
                                     debugStep += 1
+                                    keepAliveTimer.Start()
 
                                 ElseIf Not ReceivedString.IndexOf(Convert.ToChar(">")) = -1 Then
 
@@ -443,10 +444,11 @@ Partial Public Class Main
                         End If
 
                     End If
-                    ' Newest line at the top. No other routing happens while the prompt is
-                    ' showing.
+                    ' Newest line at the top, trimmed like StringToWrite: the LF left over from
+                    ' the previous CR LF would otherwise end the list's text. No other routing
+                    ' happens while the prompt is showing.
                     If commandPromptShowing Then
-                        CommandPrompt.ListBox2.Items.Insert(0, Now.ToLongTimeString & ":  " & ReceivedString.Substring(0, indexOfNewline))
+                        CommandPrompt.ListBox2.Items.Insert(0, Now.ToLongTimeString & ":  " & StringToWrite)
 
                     Else
                         If Not ReceivedString.IndexOf(Convert.ToChar("?")) = -1 And ReceivedString.IndexOf("#TEXT") = -1 Then

@@ -229,7 +229,7 @@ Partial Public Class Main
 
             If DebugMode Then
                 ' Create a writer and open the file:
-                writeError = File.AppendText("C:\Users\Public\errorLog.txt")
+                writeError = File.AppendText(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments), "errorLog.txt"))
                 Try
                     If exc.Message = "No Error" Then
                         writeError.WriteLine("Read: " & sender & vbCrLf)

@@ -63,4 +63,19 @@ Partial Public Class Main
             Thread.Sleep(50)
         Loop
     End Sub
+
+    ''' <summary>
+    ''' A change that needs logging off asks first while logging is on: Yes turns logging off and
+    ''' goes ahead, No stops the change.
+    ''' </summary>
+    Function ProceedWithLoggingChange() As Boolean
+        If loggingIsOn Then
+            If MessageBox.Show("The instrument is logging. Stop logging to make this change?", "Logging", MessageBoxButtons.YesNo) = Windows.Forms.DialogResult.Yes Then
+                Logging_Click("Nothing", Nothing)
+                Return True
+            End If
+            Return False
+        End If
+        Return True
+    End Function
 End Class

@@ -10,14 +10,6 @@ Public Class CalibrateSubForm
     End Sub
 End Class
 
-Public Class SetBP
-    Inherits System.Windows.Forms.Form
-    Public bpExpected As Boolean
-    Public BPTextBox As New TextBox
-    Public Sub SetBPTextBox(ByVal text As String)
-    End Sub
-End Class
-
 Public Class Min_Max_Setup
     Inherits System.Windows.Forms.Form
 End Class
@@ -28,42 +20,14 @@ Public Class DiscoveryForm
     End Sub
 End Class
 
-Public Class DebugScrolling
-    Inherits System.Windows.Forms.Form
-    Public Sub UpdateText(ByVal text As String)
-    End Sub
-End Class
-
 Public Class AppendOverwrite
     Inherits System.Windows.Forms.Form
-End Class
-
-Public Class VersionForm
-    Inherits System.Windows.Forms.Form
-    Public serialNumberString As String
-    Public versionString As String
-End Class
-
-Public Class CustomParameter
-    Inherits System.Windows.Forms.Form
-    Public paramName As String
-    Public paramEquation As String
 End Class
 
 Public Class ViewFile
     Inherits System.Windows.Forms.Form
     Public Sub FillListView(ByVal text As String)
     End Sub
-End Class
-
-Public Class DelCustomParameter
-    Inherits System.Windows.Forms.Form
-    Public paramName As String
-End Class
-
-Public Class CommandPrompt
-    Inherits System.Windows.Forms.Form
-    Public ListBox2 As New ListBox
 End Class
 
 Public Class AnnotateForm
@@ -79,14 +43,7 @@ Public Class CaptureForm
     Inherits System.Windows.Forms.Form
 End Class
 
-Public Class AboutBox1
-    Inherits System.Windows.Forms.Form
-End Class
-
 Partial Public Class Main
-    Function ProceedWithLoggingChange() As Boolean
-        Return True
-    End Function
     Sub Calibrate_Click(ByVal sender As Object, ByVal e As EventArgs)
     End Sub
     Sub showFileForm()

@@ -3,7 +3,9 @@
 # ioctl shim (stubs/ptyioctl.c), the stand-in (stubs/Instrument) and the program, joins the
 # stand-in and the program with a socat pseudo-terminal pair whose program end is registered as
 # a serial port, runs the program (under Xvfb when DISPLAY is unset), and stops the stand-in and
-# socat when the program exits. Arguments are passed to the program.
+# socat when the program exits. Arguments are passed to the program. The program's Restart button
+# runs restart.bat (repository root), which starts the program again with the same environment;
+# the restarted program keeps the program's output pipe open, so the stand-in stays up for it.
 set -e
 cd "$(dirname "$0")/.."
 ROOT=$PWD
@@ -26,4 +28,4 @@ STANDIN=$!
 RUN=()
 [ -z "$DISPLAY" ] && RUN=(xvfb-run -a)
 "${RUN[@]}" env MONO_IOMAP=all LD_PRELOAD="$ROOT/stubs/bin/ptyioctl.so" \
-    mono src/bin/Debug/net48/Manta2ControlSoftware.exe "$@"
+    mono src/bin/Debug/net48/Manta2ControlSoftware.exe "$@" | cat
