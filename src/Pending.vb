@@ -1,52 +1,16 @@
 ' Placeholders so the program builds; each issue replaces its own entries with the real window.
-Public Class SetBP
-    Inherits System.Windows.Forms.Form
-    Public bpExpected As Boolean
-    Public BPTextBox As New TextBox
-    Public Sub SetBPTextBox(ByVal text As String)
-    End Sub
-End Class
-
 Public Class Min_Max_Setup
     Inherits System.Windows.Forms.Form
-End Class
-
-Public Class DebugScrolling
-    Inherits System.Windows.Forms.Form
-    Public Sub UpdateText(ByVal text As String)
-    End Sub
 End Class
 
 Public Class AppendOverwrite
     Inherits System.Windows.Forms.Form
 End Class
 
-Public Class VersionForm
-    Inherits System.Windows.Forms.Form
-    Public serialNumberString As String
-    Public versionString As String
-End Class
-
-Public Class CustomParameter
-    Inherits System.Windows.Forms.Form
-    Public paramName As String
-    Public paramEquation As String
-End Class
-
 Public Class ViewFile
     Inherits System.Windows.Forms.Form
     Public Sub FillListView(ByVal text As String)
     End Sub
-End Class
-
-Public Class DelCustomParameter
-    Inherits System.Windows.Forms.Form
-    Public paramName As String
-End Class
-
-Public Class CommandPrompt
-    Inherits System.Windows.Forms.Form
-    Public ListBox2 As New ListBox
 End Class
 
 Public Class AnnotateForm
@@ -62,14 +26,7 @@ Public Class CaptureForm
     Inherits System.Windows.Forms.Form
 End Class
 
-Public Class AboutBox1
-    Inherits System.Windows.Forms.Form
-End Class
-
 Partial Public Class Main
-    Function ProceedWithLoggingChange() As Boolean
-        Return True
-    End Function
     Sub showFileForm()
     End Sub
     Sub WriteToCaptureFile(ByVal line As String)
