@@ -104,7 +104,7 @@ Public Class FileForm
     End Try
   End Sub
 
-  Private Sub Empty_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+  Private Sub Empty_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button7.Click
     Try
       Dim itemtoEmpty As ListViewItem
       Dim index As Integer

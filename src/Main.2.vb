@@ -250,15 +250,15 @@ Partial Public Class Main
                                         Exit Sub
 
                                     End If
-                                    If Not SaveFileDialog1.FileName.LastIndexOf("\") = -1 Then
-                                        savedFileName = SaveFileDialog1.FileName.Substring(SaveFileDialog1.FileName.LastIndexOf("\") + 1)
+                                    If Not SaveFileDialog1.FileName.LastIndexOf(Path.DirectorySeparatorChar) = -1 Then
+                                        savedFileName = SaveFileDialog1.FileName.Substring(SaveFileDialog1.FileName.LastIndexOf(Path.DirectorySeparatorChar) + 1)
                                     Else
                                         savedFileName = SaveFileDialog1.FileName
                                     End If
 
                                     ' The chosen folder becomes the starting folder for the next
                                     ' export.
-                                    savedSettings.exportFolderLocation = SaveFileDialog1.FileName.Substring(0, SaveFileDialog1.FileName.LastIndexOf("\"))
+                                    savedSettings.exportFolderLocation = SaveFileDialog1.FileName.Substring(0, SaveFileDialog1.FileName.LastIndexOf(Path.DirectorySeparatorChar))
                                 End If
                                 WriteFile(ReceivedString)
                                 ReceivedString = ""
@@ -381,8 +381,9 @@ Partial Public Class Main
                                             ' Row layout: data, annotation (or empty), then UTC
                                             ' time, latitude and longitude when GPS is active.
                                             ' This matches the extra header columns added above,
-                                            ' e.g. "d,t,v1,note,utc,lat,long".
-                                            myWriter.Write(ReceivedString + ",")
+                                            ' e.g. "d,t,v1,note,utc,lat,long". The data is
+                                            ' written after the annotation is asked for, so
+                                            ' Cancel drops the snapshot.
                                             If annotateSnapshot Then
                                                 If AnnotateForm.ShowDialog = Windows.Forms.DialogResult.Cancel Then
                                                     ReceivedString = ""
@@ -392,10 +393,12 @@ Partial Public Class Main
                                                     Exit Sub
 
                                                 Else
+                                                    myWriter.Write(ReceivedString + ",")
                                                     myWriter.Write(AnnotateForm.annotation & ",")
 
                                                 End If
                                             Else
+                                                myWriter.Write(ReceivedString + ",")
                                                 myWriter.Write(",")
 
                                             End If

@@ -145,15 +145,15 @@ Partial Public Class Main
                 ' write to the current file
                 If savedSettings.exportFolderLocation <> Nothing Then
                     If savedSettings.exportFolderLocation.Length > 0 Then
-                        fileName = savedSettings.exportFolderLocation & "\" & savedFileName
+                        fileName = Path.Combine(savedSettings.exportFolderLocation, savedFileName)
                     End If
                 End If
                 ' The file name becomes the first line of the text, ahead of the received
                 ' contents.
                 fileStr = logFile & vbCrLf & fileStr
                 ' An existing file of that name is deleted, so the write replaces it rather than
-                ' appending. The delete also happens when only viewing.
-                If File.Exists(fileName) Then
+                ' appending. Viewing leaves it alone.
+                If File.Exists(fileName) And Not viewingFiles Then
                     File.Delete(fileName)
                 End If
                 ' The viewer opens only if one is not already showing. Otherwise the text goes to

@@ -63,4 +63,49 @@ Partial Public Class Main
             Thread.Sleep(50)
         Loop
     End Sub
+
+    ''' <summary>
+    ''' Opens the instrument's file list while fileFormShowing is set: scrolling stops, "dir" fills
+    ''' FileForm, and scrolling resumes when the window closes.
+    ''' </summary>
+    Sub showFileForm()
+        fileFormShowing = True
+        commandsToExecute = "scroll -off|dir"
+        SendSerialData(commandsToExecute.Substring(0, commandsToExecute.IndexOf("|")))
+        FileForm.ShowDialog()
+        fileFormShowing = False
+        TurnOnScrolling()
+    End Sub
+
+    Private Sub ManageMantaFilesToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ManageMantaFilesToolStripMenuItem.Click
+        showFileForm()
+    End Sub
+
+    ''' <summary>
+    ''' Lists the .csv files of the export folder (full path and size) in SSFileForm and shows it.
+    ''' </summary>
+    Private Sub SetSnapshotLocation_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetSnapshotLocation.Click, ManagePCPDAFilesToolStripMenuItem.Click
+        Try
+            SSFileForm.InitFileList()
+            If IO.Directory.Exists(savedSettings.exportFolderLocation) Then
+                For Each csvFile As String In IO.Directory.GetFiles(savedSettings.exportFolderLocation, "*.csv")
+                    SSFileForm.AddToFileList(csvFile & DATADELIMITER & New IO.FileInfo(csvFile).Length)
+                Next
+            End If
+            SSFileForm.ShowDialog()
+        Catch ex As Exception
+            Me.HandleError(Me.Name, ex, LOGASEVENT)
+        End Try
+    End Sub
+
+    ' The file chosen in CaptureForm; received lines are appended to it while captureIsOn.
+    Public captureFileName As String = ""
+
+    Sub WriteToCaptureFile(ByVal line As String)
+        Try
+            IO.File.AppendAllText(captureFileName, line)
+        Catch ex As Exception
+            HandleError(ex.Message, ex, TRACEONLY)
+        End Try
+    End Sub
 End Class

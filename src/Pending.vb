@@ -34,10 +34,6 @@ Public Class DebugScrolling
     End Sub
 End Class
 
-Public Class AppendOverwrite
-    Inherits System.Windows.Forms.Form
-End Class
-
 Public Class VersionForm
     Inherits System.Windows.Forms.Form
     Public serialNumberString As String
@@ -50,12 +46,6 @@ Public Class CustomParameter
     Public paramEquation As String
 End Class
 
-Public Class ViewFile
-    Inherits System.Windows.Forms.Form
-    Public Sub FillListView(ByVal text As String)
-    End Sub
-End Class
-
 Public Class DelCustomParameter
     Inherits System.Windows.Forms.Form
     Public paramName As String
@@ -66,16 +56,7 @@ Public Class CommandPrompt
     Public ListBox2 As New ListBox
 End Class
 
-Public Class AnnotateForm
-    Inherits System.Windows.Forms.Form
-    Public annotation As String
-End Class
-
 Public Class Form1
-    Inherits System.Windows.Forms.Form
-End Class
-
-Public Class CaptureForm
     Inherits System.Windows.Forms.Form
 End Class
 
@@ -89,11 +70,7 @@ Partial Public Class Main
     End Function
     Sub Calibrate_Click(ByVal sender As Object, ByVal e As EventArgs)
     End Sub
-    Sub showFileForm()
-    End Sub
     Public Sub SensorInfoToolStripMenuItem_Click(ByVal sender As Object, ByVal e As EventArgs)
-    End Sub
-    Sub WriteToCaptureFile(ByVal line As String)
     End Sub
     Sub InitCalibrateMenu()
     End Sub

@@ -68,11 +68,12 @@ Public Class SSFileForm
             Me.SaveFileDialog1.Filter = "CSV Files (*.csv)|*.csv|All files (*.*)|*.*"
             Me.SaveFileDialog1.FilterIndex = 0
             If (Me.SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK) Then
-                ' A full path is split at its last backslash. For example, "C:\Data\run1.csv"
-                ' gives the export folder "C:\Data". A bare name is placed under \My Documents.
-                If (Me.SaveFileDialog1.FileName.LastIndexOf("\") <> -1) Then
+                ' A full path is split at its last directory separator. For example,
+                ' "C:\Data\run1.csv" gives the export folder "C:\Data". A bare name is placed under
+                ' \My Documents.
+                If (Me.SaveFileDialog1.FileName.LastIndexOf(System.IO.Path.DirectorySeparatorChar) <> -1) Then
                     Main.savedSettings.SnapshotFileLocation = Me.SaveFileDialog1.FileName
-                    Main.savedSettings.exportFolderLocation = Me.SaveFileDialog1.FileName.Substring(0, Me.SaveFileDialog1.FileName.LastIndexOf("\"))
+                    Main.savedSettings.exportFolderLocation = Me.SaveFileDialog1.FileName.Substring(0, Me.SaveFileDialog1.FileName.LastIndexOf(System.IO.Path.DirectorySeparatorChar))
                 Else
                     Main.savedSettings.SnapshotFileLocation = "\My Documents\" & Me.SaveFileDialog1.FileName
                     Main.savedSettings.exportFolderLocation = "\My Documents"
