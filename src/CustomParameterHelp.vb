@@ -20,7 +20,9 @@ Public Class CustomParameterHelp
     End Sub
 
     Private Sub Button2_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
-        ' Hides instead of closing, so the form instance is kept for reuse.
+        ' Hides instead of closing, so the form instance is kept for reuse. The result ends a
+        ' ShowDialog opened from another dialog; under Mono, Hide alone leaves that dialog disabled.
+        Me.DialogResult = DialogResult.OK
         Me.Hide()
     End Sub
 

@@ -645,9 +645,9 @@ Partial Public Class Main
                             ' Every generated tap-water control has a name containing
                             ' "TextBoxTapWater", so this one test removes labels and boxes alike,
                             ' but only from NewMantaSetup. Disposing takes each control out of the
-                            ' collection being enumerated. The second, identical pass removes any
-                            ' control the first pass left in place.
-                            For Each ctl As Control In NewMantaSetup.Controls
+                            ' collection, so the first pass walks a copy of it; the second, identical
+                            ' pass then finds none left.
+                            For Each ctl As Control In NewMantaSetup.Controls.Cast(Of Control)().ToArray()
                                 If ctl.Name.Contains("TextBoxTapWater") Then
                                     ctl.Text = ""
                                     ctl.Name = "blah" & paramsIdx

@@ -511,7 +511,6 @@ Partial Class NewMantaSetup
         '
         'MenuStrip1
         '
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SetMinMaxToolStripMenuItem})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(547, 24)
@@ -526,6 +525,8 @@ Partial Class NewMantaSetup
         Me.SetMinMaxToolStripMenuItem.Size = New System.Drawing.Size(86, 20)
         Me.SetMinMaxToolStripMenuItem.Text = "Set Min/Max"
         Me.SetMinMaxToolStripMenuItem.Visible = False
+        ' Added after its ShortcutKeys are set: Mono takes an item's shortcut only when it has one as it is added.
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.SetMinMaxToolStripMenuItem})
         '
         'Button14
         '

@@ -18,10 +18,6 @@ Public Class SetBP
     End Sub
 End Class
 
-Public Class Min_Max_Setup
-    Inherits System.Windows.Forms.Form
-End Class
-
 Public Class DebugScrolling
     Inherits System.Windows.Forms.Form
     Public Sub UpdateText(ByVal text As String)
@@ -63,10 +59,6 @@ End Class
 Public Class AnnotateForm
     Inherits System.Windows.Forms.Form
     Public annotation As String
-End Class
-
-Public Class Form1
-    Inherits System.Windows.Forms.Form
 End Class
 
 Public Class CaptureForm

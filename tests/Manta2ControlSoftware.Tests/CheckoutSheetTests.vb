@@ -1,0 +1,236 @@
+Imports System.Diagnostics
+Imports System.Drawing
+Imports System.IO
+Imports Manta2_Control_Software
+Imports NPOI.HSSF.UserModel
+Imports Xunit
+
+<Collection("Program")>
+Public Class CheckoutSheetTests
+    ' Under MONO_IOMAP a write turns the "\" of SetupFileDir into folders, while the sheet's check
+    ' wants the flat name: the workbook lives in the folders and the flat name links to it.
+    Private Const Folders As String = "Z:/Operations/Snap shots & Log files/NewMantaSetup/"
+    Private Const Flat As String = "Z:\Operations\Snap shots & Log files\NewMantaSetup\"
+    Private ReadOnly fixture As ProgramFixture
+    Private sheet As NewMantaSetup
+
+    Public Sub New(ByVal fixture As ProgramFixture)
+        Me.fixture = fixture
+    End Sub
+
+    ''' <summary>A workbook with the given sheets whose first sheet holds the values down one column.</summary>
+    Private Shared Sub MakeBook(ByVal name As String, ByVal col As Integer, ByVal values() As String, ByVal ParamArray sheets() As String)
+        Directory.CreateDirectory(Folders)
+        Dim book As New HSSFWorkbook()
+        For Each s In sheets
+            book.CreateSheet(s)
+        Next
+        For r = 0 To values.Length - 1
+            book.GetSheetAt(0).CreateRow(r).CreateCell(col).SetCellValue(values(r))
+        Next
+        Using fs = File.Create(Folders & name)
+            book.Write(fs)
+        End Using
+        Process.Start("ln", "-sf '" & Path.GetFullPath(Folders & name) & "' '" & Flat & name & "'").WaitForExit()
+    End Sub
+
+    Private Shared Function Book(ByVal name As String) As HSSFWorkbook
+        Using fs = File.OpenRead(Folders & name)
+            Return New HSSFWorkbook(fs)
+        End Using
+    End Function
+
+    ''' <summary>Opens the sheet from the Setup menu on fresh workbooks of serial 12345678. The
+    ''' tap-water rows come with the "p" of an opening that does not expand the sheet first.</summary>
+    Private Sub OpenSheet(Optional ByVal rows As Boolean = False)
+        For tries = 1 To If(rows, 2, 1)
+            If tries = 2 Then CloseSheet()
+            MakeBook("5678.xls", 26, {"SO-4711", "12345678", "Manta+35", "760", "5678L.log"}, "Setup", "Tank Log", "Cal Log", "Comments", "Sensor Pic")
+            MakeBook("MasterList.xls", 0, {}, "sheet1")
+            Ui.Post(Sub() Ui.Forms.Main.SetupToolStripMenuItem.PerformClick())
+            sheet = Ui.OpenWindow(Of NewMantaSetup)()
+            Assert.True(Ui.WaitFor(Function() Ui.Forms.Main.commandsToExecute = ""))
+            If rows AndAlso TapBox("Temp deg C") IsNot Nothing Then Return
+        Next
+        Assert.False(rows, "no tap-water rows")
+    End Sub
+
+    Private Sub CloseSheet()
+        Ui.Run(Sub()
+                   Ui.Forms.CustomMessageBox.Hide()
+                   sheet.Close()
+               End Sub)
+        Assert.True(Ui.WaitFor(Function() Ui.Forms.Main.commandsToExecute = ""))
+    End Sub
+
+    Private Function TapBox(ByVal param As String) As Control
+        Return Ui.Run(Function() sheet.Controls.Cast(Of Control)().FirstOrDefault(Function(c) TypeOf c Is TextBox AndAlso c.Name.StartsWith("TextBoxTapWater") AndAlso param.Equals(c.Tag)))
+    End Function
+
+    <Fact>
+    Public Sub OpeningLoadsColumnAAAndQueuesP()
+        Dim mark = fixture.Received.ToString().Length
+        OpenSheet()
+        Dim fields = Ui.Run(Function() {sheet.TextBox1.Text, sheet.TextBox5.Text, sheet.TextBox3.Text, sheet.TextBox2.ReadOnly.ToString()})
+        CloseSheet()
+        Assert.Equal({"SO-4711", "Manta+35", "760", "True"}, fields)
+        Assert.Contains("< p" & vbLf, fixture.ReceivedSince(mark).Replace(vbCr, ""))
+    End Sub
+
+    <Fact>
+    Public Sub OnlyAnEightDigitSerialNamesLogFileAndWorkbook()
+        OpenSheet()
+        Dim logName = Ui.Forms.Main.logFileName
+        Dim names = Ui.Run(Function()
+                               sheet.TextBox2.Text = "8765432"
+                               Dim seven = sheet.TextBox4.Text & " " & sheet.SetupFileName
+                               sheet.TextBox2.Text = "87654321"
+                               Dim eight = sheet.TextBox4.Text & " " & sheet.SetupFileName & " " & Ui.Forms.Main.logFileName
+                               sheet.TextBox2.Text = "12345678"
+                               Ui.Forms.Main.logFileName = logName
+                               Return {seven, eight}
+                           End Function)
+        CloseSheet()
+        Assert.Equal({"5678L.log 5678.xls", "4321L.log 4321.xls 4321L.log"}, names)
+    End Sub
+
+    <Fact>
+    Public Sub TapWaterBoxesShowReadingsColouredByLimits()
+        OpenSheet(True)
+        Dim boxes = {TapBox("Temp deg C"), TapBox("Turb NTU"), TapBox("Depth m")}
+        Assert.True(Ui.WaitFor(Function() boxes.All(Function(b) b.Text <> "")))
+        Dim colours = Ui.Run(Function() boxes.Select(Function(b) b.BackColor).ToArray())
+        Dim temp = Ui.Run(Function() Val(boxes(0).Text))
+        CloseSheet()
+        ' Temp 22.5 within 20 to 30, turbidity 1.2 under its minimum 2, depth without limits.
+        Assert.Equal({Color.Green, Color.Red, Color.Green}, colours)
+        Assert.InRange(temp, 20, 30)
+    End Sub
+
+    <Fact>
+    Public Sub LimitsWindowCarriesEditedLimitsToTheSheet()
+        OpenSheet(True)
+        Ui.Run(Sub() sheet.SetMinMaxToolStripMenuItem.PerformClick())
+        Dim limits = Ui.OpenWindow(Of Min_Max_Setup)()
+        Dim turbMin = Ui.Run(Function() limits.Controls.Cast(Of Control)().First(Function(c) c.Name.StartsWith("TextBoxTapWaterMin") AndAlso "Turb NTU".Equals(c.Tag)))
+        Ui.Run(Sub()
+                   turbMin.Text = "0"
+                   limits.OKButton.PerformClick()
+               End Sub)
+        Dim label = Ui.Run(Function() sheet.Controls(turbMin.Name).Text)
+        Dim turb = TapBox("Turb NTU")
+        Dim green = Ui.WaitFor(Function() turb.BackColor = Color.Green)
+        CloseSheet()
+        Assert.Equal("0", label)
+        Assert.True(green)
+    End Sub
+
+    <Fact>
+    Public Sub SensorPhotoLandsInSensorPicSheet()
+        OpenSheet()
+        Ui.Post(Sub() sheet.Button6.PerformClick())
+        Dim photo = Ui.OpenWindow(Of Form1)()
+        Ui.Run(Sub() photo.Button1.PerformClick())
+        Assert.True(Ui.WaitFor(Function() Not photo.Modal))
+        CloseSheet()
+        Dim pic = Book("5678.xls").GetSheet("Sensor Pic").DrawingPatriarch
+        Assert.Equal(1, CType(pic, HSSFPatriarch).Children.Count)
+    End Sub
+
+    <Fact>
+    Public Sub SaveWritesColumnAAAndProgramsTheInstrumentUpToRestart()
+        OpenSheet(True)
+        Dim sensors = fixture.Instrument.Answer("si").Split(CChar(vbLf)).Select(Function(l) l.Trim().Split(","c)).Where(Function(f) f.Length = 7).ToArray()
+        Dim mark = fixture.Received.ToString().Length
+        Ui.Run(Sub()
+                   sheet.TextBox1.Text = "SO-9"
+                   sheet.Button3.PerformClick()
+               End Sub)
+        ' The last step would restart the program: the test takes it off the queue.
+        Dim restart = Ui.WaitFor(Function()
+                                     If Ui.Forms.Main.commandsToExecute <> "restart" Then Return False
+                                     Ui.Forms.Main.commandsToExecute = ""
+                                     Ui.Forms.Main.settingSNs = False
+                                     Return True
+                                 End Function, 90)
+        Dim sent = ""
+        Ui.WaitFor(Function()
+                       sent = fixture.ReceivedSince(mark).Replace(vbCr, "").Replace(vbLf, "|")
+                       Return sent.EndsWith("< exit|< exit|")
+                   End Function, 5)
+        For Each f In sensors ' the sensors' own serials back, and scrolling that "pt" stopped
+            fixture.Instrument.Answer("pt " & f(5))
+            fixture.Instrument.Answer("sn " & f(1))
+            fixture.Instrument.Answer("exit")
+        Next
+        Ui.Run(Sub() Ui.Forms.Main.TurnOnScrolling())
+        CloseSheet()
+        Dim setup = Book("5678.xls").GetSheet("Setup")
+        Assert.True(restart)
+        Assert.Contains("< bp 760|< wconfig|< log -f 5678L.log|< wconfig|< pt 1|< se 0|< sn 12345678|< cf w|< exit|< pt 2|", sent)
+        Assert.EndsWith("|< pt 7|< se 0|< sn 12345678|< cf w|< exit|< exit|", sent)
+        Assert.Equal("SO-9", setup.GetRow(0).GetCell(26).StringCellValue)
+        Assert.Equal("12345678", setup.GetRow(14).GetCell(26).StringCellValue) ' TurbSN
+        Assert.Equal(1, CType(setup.DrawingPatriarch, HSSFPatriarch).Children.Count)
+    End Sub
+
+    <Fact>
+    Public Sub SaveLogAndCalFilesFillsTheirSheets()
+        OpenSheet()
+        Ui.Run(Sub() sheet.Button8.PerformClick())
+        Dim box As Form = Nothing
+        Assert.True(Ui.WaitFor(Function()
+                                   box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
+                                   Return box IsNot Nothing
+                               End Function))
+        Ui.Run(Sub() box.Close())
+        CloseSheet()
+        Dim wb = Book("5678.xls")
+        Assert.Equal("Temp_deg_C", wb.GetSheet("Tank Log").GetRow(0).GetCell(2).StringCellValue)
+        Assert.Equal("06/03/24", wb.GetSheet("Tank Log").GetRow(1).GetCell(0).StringCellValue)
+        Assert.Equal("pH_units", wb.GetSheet("Cal Log").GetRow(1).GetCell(2).StringCellValue)
+    End Sub
+
+    <Fact>
+    Public Sub SaveAllAndCloseAppendsTheSummaryRowAndCloses()
+        OpenSheet()
+        MakeBook("MasterList.xls", 0, {"SN", "00001111"}, "sheet1")
+        Ui.Run(Sub()
+                   sheet.TextBox19.Text = "12/20/26"
+                   sheet.Button11.PerformClick()
+               End Sub)
+        Assert.False(Ui.Run(Function() sheet.Visible))
+        Dim row = Book("MasterList.xls").GetSheet("sheet1").GetRow(2)
+        Assert.Equal({"12345678", "SO-4711", "Manta+35", "12/20/26"}, Enumerable.Range(0, 4).Select(Function(i) row.GetCell(i).StringCellValue).ToArray())
+    End Sub
+
+    <Fact>
+    Public Sub ZoomButtonsScaleTheControls()
+        OpenSheet()
+        Dim widths = Ui.Run(Function()
+                                Dim w0 = sheet.Button12.Width
+                                sheet.Button1.PerformClick()
+                                Dim w1 = sheet.Button12.Width
+                                sheet.Button4.PerformClick()
+                                Return {w0, w1, sheet.Button12.Width}
+                            End Function)
+        CloseSheet()
+        Assert.InRange(widths(1), CInt(widths(0) * 1.09) - 1, CInt(widths(0) * 1.09) + 1)
+        Assert.InRange(widths(2), CInt(widths(1) * 0.9) - 1, CInt(widths(1) * 0.9) + 1)
+    End Sub
+
+    <Fact>
+    Public Sub EachHelpButtonShowsItsHelpAndGivesTheSheetBack()
+        OpenSheet()
+        Dim buttons = Ui.Run(Function() {sheet.Button14, sheet.Button13, sheet.Button7, sheet.Button5, sheet.Button9, sheet.Button10})
+        For n = 1 To 6
+            Dim b = buttons(n - 1)
+            Ui.Post(Sub() b.PerformClick())
+            Dim help = Ui.OpenWindow(Of CustomParameterHelp)()
+            Assert.StartsWith("Help " & n & " - ", Ui.Run(Function() help.TextBox1.Text))
+            Ui.Run(Sub() help.Button2.PerformClick())
+            Assert.True(Ui.WaitFor(Function() Not help.Modal AndAlso sheet.Enabled))
+        Next
+        CloseSheet()
+    End Sub
+End Class
