@@ -20,6 +20,6 @@ Public Class CustomParameter
 
     Private Sub Help_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Help.Click
         CustomParameterHelp.myLabel = ""
-        CustomParameterHelp.Show()
+        CustomParameterHelp.ShowDialog()
     End Sub
 End Class

@@ -27,5 +27,5 @@ STANDIN=$!
 
 RUN=()
 [ -z "$DISPLAY" ] && RUN=(xvfb-run -a)
-"${RUN[@]}" env MONO_IOMAP=all LD_PRELOAD="$ROOT/stubs/bin/ptyioctl.so" \
+"${RUN[@]}" env LD_PRELOAD="$ROOT/stubs/bin/ptyioctl.so" \
     mono src/bin/Debug/net48/Manta2ControlSoftware.exe "$@" | cat

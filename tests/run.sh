@@ -5,4 +5,4 @@ set -e
 cd "$(dirname "$0")/.."
 mkdir -p stubs/bin
 gcc -shared -fPIC -o stubs/bin/ptyioctl.so stubs/ptyioctl.c -ldl
-MONO_IOMAP=all LD_PRELOAD="$PWD/stubs/bin/ptyioctl.so" xvfb-run -a dotnet test tests/Manta2ControlSoftware.Tests "$@"
+LD_PRELOAD="$PWD/stubs/bin/ptyioctl.so" xvfb-run -a -s "-screen 0 1600x1200x24" dotnet test tests/Manta2ControlSoftware.Tests "$@"

@@ -1,4 +1,3 @@
-Imports System.Diagnostics
 Imports System.Drawing
 Imports System.IO
 Imports Manta2_Control_Software
@@ -7,10 +6,8 @@ Imports Xunit
 
 <Collection("Program")>
 Public Class CheckoutSheetTests
-    ' Under MONO_IOMAP a write turns the "\" of SetupFileDir into folders, while the sheet's check
-    ' wants the flat name: the workbook lives in the folders and the flat name links to it.
-    Private Const Folders As String = "Z:/Operations/Snap shots & Log files/NewMantaSetup/"
-    Private Const Flat As String = "Z:\Operations\Snap shots & Log files\NewMantaSetup\"
+    ' SetupFileDir: Mono takes its "\" as ordinary characters, a file-name prefix in the working folder.
+    Private Const Folder As String = "Z:\Operations\Snap shots & Log files\NewMantaSetup\"
     Private ReadOnly fixture As ProgramFixture
     Private sheet As NewMantaSetup
 
@@ -20,7 +17,6 @@ Public Class CheckoutSheetTests
 
     ''' <summary>A workbook with the given sheets whose first sheet holds the values down one column.</summary>
     Private Shared Sub MakeBook(ByVal name As String, ByVal col As Integer, ByVal values() As String, ByVal ParamArray sheets() As String)
-        Directory.CreateDirectory(Folders)
         Dim book As New HSSFWorkbook()
         For Each s In sheets
             book.CreateSheet(s)
@@ -28,14 +24,13 @@ Public Class CheckoutSheetTests
         For r = 0 To values.Length - 1
             book.GetSheetAt(0).CreateRow(r).CreateCell(col).SetCellValue(values(r))
         Next
-        Using fs = File.Create(Folders & name)
+        Using fs = File.Create(Folder & name)
             book.Write(fs)
         End Using
-        Process.Start("ln", "-sf '" & Path.GetFullPath(Folders & name) & "' '" & Flat & name & "'").WaitForExit()
     End Sub
 
     Private Shared Function Book(ByVal name As String) As HSSFWorkbook
-        Using fs = File.OpenRead(Folders & name)
+        Using fs = File.OpenRead(Folder & name)
             Return New HSSFWorkbook(fs)
         End Using
     End Function
@@ -49,6 +44,7 @@ Public Class CheckoutSheetTests
             MakeBook("MasterList.xls", 0, {}, "sheet1")
             Ui.Post(Sub() Ui.Forms.Main.SetupToolStripMenuItem.PerformClick())
             sheet = Ui.OpenWindow(Of NewMantaSetup)()
+            Ui.Run(Sub() sheet.Location = Point.Empty) ' on screen whole, for its screenshots
             Assert.True(Ui.WaitFor(Function() Ui.Forms.Main.commandsToExecute = ""))
             If rows AndAlso TapBox("Temp deg C") IsNot Nothing Then Return
         Next

@@ -168,7 +168,7 @@ Public Class LoggingAndSettingsTests
     <Fact>
     Sub CustomParameterIsCreatedWithHelpAndDeleted()
         Dim c = Open(Of CustomParameter)(M.ToolStripMenuItem1)
-        Enter(c.Help)
+        Ui.Post(Sub() c.Help.PerformClick())
         Dim h = Ui.OpenWindow(Of CustomParameterHelp)()
         Assert.Contains(vbCrLf & "Temp_deg_C" & vbCrLf, Ui.Run(Function() h.TextBox1.Text))
         Enter(h.Button2)
