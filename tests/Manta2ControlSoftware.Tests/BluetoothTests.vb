@@ -15,12 +15,8 @@ Public Class BluetoothTests
     Public Sub BluetoothButtonOpensDiscoveryWithSerialPortServiceAndReportsNoRadio()
         Ui.Post(Sub() Ui.Forms.Main.Button1.PerformClick())
         Dim discovery = Ui.OpenWindow(Of DiscoveryForm)()
-        Dim box As Form = Nothing
-        Assert.True(Ui.WaitFor(Function()
-                                   box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
-                                   Return box IsNot Nothing
-                               End Function))
-        Dim text = CStr(box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box))
+        Dim box = Ui.OpenWindow("MessageBoxForm")
+        Dim text = Ui.MessageText(box)
         Ui.Run(Sub() box.Close())
         Dim service = Ui.Run(Function() DirectCast(discovery.ComboBox1.SelectedItem, BluetoothServiceItem).Uuid)
         Dim services = Ui.Run(Function() discovery.ComboBox1.Items.Count)

@@ -174,11 +174,7 @@ Public Class CheckoutSheetTests
     Public Sub SaveLogAndCalFilesFillsTheirSheets()
         OpenSheet()
         Ui.Run(Sub() sheet.Button8.PerformClick())
-        Dim box As Form = Nothing
-        Assert.True(Ui.WaitFor(Function()
-                                   box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
-                                   Return box IsNot Nothing
-                               End Function))
+        Dim box = Ui.OpenWindow("MessageBoxForm")
         Ui.Run(Sub() box.Close())
         CloseSheet()
         Dim wb = Book("5678.xls")

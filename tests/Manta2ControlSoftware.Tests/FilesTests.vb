@@ -38,9 +38,7 @@ Public Class FilesTests
 
     ''' <summary>Clicks the button captioned text on the open window of that type name.</summary>
     Private Sub Press(ByVal typeName As String, ByVal text As String)
-        Dim find = Function() Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(x) x.Visible AndAlso x.GetType().Name = typeName)
-        Assert.True(Ui.WaitFor(Function() find() IsNot Nothing), typeName)
-        Dim f = Ui.Run(find)
+        Dim f = Ui.OpenWindow(typeName)
         Ui.Run(Sub() f.Controls.OfType(Of Button)().First(Function(b) b.Text = text).PerformClick())
         Assert.True(Ui.WaitFor(Function() Not f.Visible AndAlso Not f.Modal))
     End Sub

@@ -48,16 +48,11 @@ Public Class LoggingAndSettingsTests
     End Sub
 
     Shared Function Answer(Optional result As DialogResult = DialogResult.OK) As String
-        Dim box As Form = Nothing
-        Dim shown = Function()
-                        box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.Visible)
-                        Return box IsNot Nothing
-                    End Function
-        Assert.True(Ui.WaitFor(shown, 10), "no message box")
+        Dim box = Ui.OpenWindow("MessageBoxForm", 10)
         Return Ui.Run(Function()
                           box.DialogResult = result
                           box.Close()
-                          Return box.Text & ": " & box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)
+                          Return box.Text & ": " & Ui.MessageText(box)
                       End Function)
     End Function
 

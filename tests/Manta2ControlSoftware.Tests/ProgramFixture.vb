@@ -103,12 +103,27 @@ Friend Module Ui
 
     ''' <summary>Waits for a visible window of the given type and returns it.</summary>
     Public Function OpenWindow(Of T As Form)(Optional ByVal seconds As Double = 10) As T
-        Dim found As T = Nothing
+        Return DirectCast(OpenWindow(Function(f) TypeOf f Is T, seconds), T)
+    End Function
+
+    ''' <summary>Waits for a visible window whose type has the given name (under Mono a MessageBox
+    ''' is a "MessageBoxForm") and returns it.</summary>
+    Public Function OpenWindow(ByVal typeName As String, Optional ByVal seconds As Double = 20) As Form
+        Return OpenWindow(Function(f) f.GetType().Name = typeName, seconds)
+    End Function
+
+    Private Function OpenWindow(ByVal match As Func(Of Form, Boolean), ByVal seconds As Double) As Form
+        Dim found As Form = Nothing
         WaitFor(Function()
-                    found = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible)
+                    found = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso match(f))
                     Return found IsNot Nothing
                 End Function, seconds)
         Assert.NotNull(found)
         Return found
+    End Function
+
+    ''' <summary>The text a Mono message box shows.</summary>
+    Public Function MessageText(ByVal box As Form) As String
+        Return CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
     End Function
 End Module

@@ -108,11 +108,7 @@ Public Class SensorsCalibrationTests
         Assert.True(Settled())
 
         Ui.Post(Sub() Ui.Forms.Main.Calibrate_Click(New ToolStripMenuItem("No such"), EventArgs.Empty))
-        Dim box As Form = Nothing
-        Assert.True(Ui.WaitFor(Function()
-                                   box = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.Visible AndAlso f.GetType().Name = "MessageBoxForm")
-                                   Return box IsNot Nothing
-                               End Function, 10))
+        Dim box = Ui.OpenWindow("MessageBoxForm", 10)
         Assert.False(Ui.Run(Function() Ui.Forms.CalibrateSubForm.Visible))
         Ui.Run(Sub() box.Close())
         Assert.True(Settled())
