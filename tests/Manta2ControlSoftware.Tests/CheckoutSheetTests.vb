@@ -56,7 +56,8 @@ Public Class CheckoutSheetTests
                    Ui.Forms.CustomMessageBox.Hide()
                    sheet.Close()
                End Sub)
-        Assert.True(Ui.WaitFor(Function() Ui.Forms.Main.commandsToExecute = ""))
+        ' Its ShowDialog must have returned before the next opening calls it again.
+        Assert.True(Ui.WaitFor(Function() Ui.Forms.Main.commandsToExecute = "" AndAlso Not sheet.Modal))
     End Sub
 
     Private Function TapBox(ByVal param As String) As Control
@@ -192,6 +193,7 @@ Public Class CheckoutSheetTests
                    sheet.Button11.PerformClick()
                End Sub)
         Assert.False(Ui.Run(Function() sheet.Visible))
+        Assert.True(Ui.WaitFor(Function() Not sheet.Modal))
         Dim row = Book("MasterList.xls").GetSheet("sheet1").GetRow(2)
         Assert.Equal({"12345678", "SO-4711", "Manta+35", "12/20/26"}, Enumerable.Range(0, 4).Select(Function(i) row.GetCell(i).StringCellValue).ToArray())
     End Sub
