@@ -7,10 +7,11 @@ Public Class CalibrateSubForm
     Friend values As New List(Of Single)
 
     ''' <summary>
-    ''' "#TEXT1: " starts the text afresh; the "#TEXTn:" tag itself is not shown.
+    ''' "#TEXT1: " with text after it starts the text afresh; a bare "#TEXT1: ", as after "Done",
+    ''' keeps what is shown. The "#TEXTn:" tag itself is not shown.
     ''' </summary>
     Public Sub SetTextBox(ByVal text As String)
-        If text.StartsWith("#TEXT1") Then
+        If text.StartsWith("#TEXT1") And text.Substring(text.IndexOf(":") + 1).Trim().Length > 0 Then
             TextBox1.Clear()
         End If
         If text.StartsWith("#TEXT") Then
@@ -39,9 +40,14 @@ Public Class CalibrateSubForm
 
     ''' <summary>
     ''' The caption goes to the instrument; Main.SendSerialData maps it to the instrument's answer.
+    ''' Quit (or Sortir) is sent as EXIT, which ends the dialogue, so the window closes.
     ''' </summary>
     Private Sub OptionButton_Click(ByVal sender As Object, ByVal e As EventArgs)
-        Main.SendSerialData(DirectCast(sender, Button).Text)
+        Dim caption As String = DirectCast(sender, Button).Text
+        Main.SendSerialData(caption)
+        If caption.Contains("Quit") Or caption.Contains("Sort") Then
+            Close()
+        End If
     End Sub
 
     Public Sub AddValueToGraph(ByVal value As Single)

@@ -40,6 +40,9 @@ Public Class CustomMessageBox
 
     Public Shadows Function ShowDialog() As DialogResult
         If Visible Then Hide()
+        ' Once shown modeless, the window keeps its handle and stays among the open forms, all
+        ' of which Mono's ShowDialog disables, this one too.
+        If IsHandleCreated Then DestroyHandle()
         Return MyBase.ShowDialog()
     End Function
 

@@ -175,8 +175,8 @@ Public Class FileForm
   Private Sub FileForm_Activated(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Activated
     Label1.Visible = False
     ' Activated fires every time the window regains focus. alreadyShowing makes the automatic
-    ' select-and-export run only once.
-    If exportAll And Not alreadyShowing Then
+    ' select-and-export run only once, and only once the listing has arrived.
+    If exportAll And Not alreadyShowing And ListView1.Items.Count > 0 Then
       alreadyShowing = True
       SelectAll_Click(sender, e)
       Export_Click(sender, e)
@@ -215,6 +215,9 @@ Public Class FileForm
     Catch
 
     End Try
+    ' The listing comes after the window is activated (under Mono without a window manager,
+    ' Activated does not come at all), so an automatic export starts here.
+    FileForm_Activated(Me, EventArgs.Empty)
   End Sub
 
 

@@ -242,10 +242,11 @@ Partial Public Class Main
                                     SaveFileDialog1.CheckFileExists = False
                                     SaveFileDialog1.OverwritePrompt = True
 
-                                    ' Cancel abandons the download by clearing the list and
-                                    ' leaving file mode.
+                                    ' Cancel abandons the download by clearing the list, the
+                                    ' received text and file mode.
                                     If SaveFileDialog1.ShowDialog = Windows.Forms.DialogResult.Cancel Then
                                         stringOfFilesToGet = ""
+                                        ReceivedString = ""
                                         receivingFiles = False
                                         Exit Sub
 

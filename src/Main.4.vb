@@ -998,7 +998,7 @@ Partial Public Class Main
                                 ' Minutes are shown as hours plus the remainder: 120 gives "2 hr 0
                                 ' min", and 45 gives "45 min".
                                 If logIntervalInteger >= 60 Then
-                                    ToolStripStatusLabel4.Text += Convert.ToUInt16(logIntervalInteger / 60).ToString + " hr "
+                                    ToolStripStatusLabel4.Text += Convert.ToUInt16(logIntervalInteger \ 60).ToString + " hr "
                                 End If
                                 ToolStripStatusLabel4.Text += (logIntervalInteger Mod 60).ToString + " min"
                             End If

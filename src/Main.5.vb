@@ -454,7 +454,7 @@ Partial Public Class Main
         TurnOnScrolling()
     End Sub
 
-    Private Sub CustomScroll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CustomScroll.Click
+    Private Sub CustomScroll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
         ' Clearing on click lets a fresh number be typed without the " seconds" suffix.
         CustomScroll.Text = ""
     End Sub

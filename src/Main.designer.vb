@@ -52,6 +52,7 @@ Partial Class Main
         Me.ControlSoftwareVersionToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.LoggingToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ManageMantaFilesToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.ExportAllFilesToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.LoggingIntervalToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.MantaWarmupTimeToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripMenuItem14 = New System.Windows.Forms.ToolStripMenuItem
@@ -400,13 +401,18 @@ Partial Class Main
         'LoggingToolStripMenuItem
         '
         resources.ApplyResources(Me.LoggingToolStripMenuItem, "LoggingToolStripMenuItem")
-        Me.LoggingToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ManageMantaFilesToolStripMenuItem, Me.LoggingIntervalToolStripMenuItem, Me.CalRecordToolStripMenuItem, Me.SensorInfoToolStripMenuItem, Me.CalibrateToolStripMenuItem, Me.Manta2VersionToolStripMenuItem, Me.ToolStripMenuItem1, Me.DeleteACustomParameterToolStripMenuItem})
+        Me.LoggingToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ManageMantaFilesToolStripMenuItem, Me.ExportAllFilesToolStripMenuItem, Me.LoggingIntervalToolStripMenuItem, Me.CalRecordToolStripMenuItem, Me.SensorInfoToolStripMenuItem, Me.CalibrateToolStripMenuItem, Me.Manta2VersionToolStripMenuItem, Me.ToolStripMenuItem1, Me.DeleteACustomParameterToolStripMenuItem})
         Me.LoggingToolStripMenuItem.Name = "LoggingToolStripMenuItem"
         '
         'ManageMantaFilesToolStripMenuItem
         '
         resources.ApplyResources(Me.ManageMantaFilesToolStripMenuItem, "ManageMantaFilesToolStripMenuItem")
         Me.ManageMantaFilesToolStripMenuItem.Name = "ManageMantaFilesToolStripMenuItem"
+        '
+        'ExportAllFilesToolStripMenuItem
+        '
+        resources.ApplyResources(Me.ExportAllFilesToolStripMenuItem, "ExportAllFilesToolStripMenuItem")
+        Me.ExportAllFilesToolStripMenuItem.Name = "ExportAllFilesToolStripMenuItem"
         '
         'LoggingIntervalToolStripMenuItem
         '
@@ -716,6 +722,7 @@ Partial Class Main
     Friend WithEvents ControlSoftwareVersionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents LoggingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ManageMantaFilesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExportAllFilesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents LoggingIntervalToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents MantaWarmupTimeToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem14 As System.Windows.Forms.ToolStripMenuItem

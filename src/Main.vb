@@ -99,9 +99,11 @@ Partial Public Class Main
         End If
     End Sub
 
-    Private Sub ExportAllFiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub ExportAllFiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportAllFilesToolStripMenuItem.Click
         Try
             FileForm.exportAll = True
+            ' The listing is rebuilt even when unchanged; the automatic export starts on it.
+            lastdir = ""
             Me.showFileForm()
         Catch ex As Exception
             Me.HandleError(Me.Name, ex, LOGASEVENT)
@@ -120,6 +122,8 @@ Partial Public Class Main
 
 
     Private Sub Main_Load(ByVal sender As Object, ByVal e As EventArgs) Handles MyBase.Load
+        ' A click in the custom scroll box itself; Mono raises the item's Click on Return only.
+        AddHandler CustomScroll.TextBox.Click, AddressOf CustomScroll_Click
         Try
             ' CurrentDeployment throws when the program was not installed through ClickOnce, and
             ' the Catch then uses a fixed version. Main_Paint splits ProdVer on dots and reads two

@@ -50,6 +50,10 @@ Public Class ConnectionTests
                End Sub)
     End Sub
 
+    Private Shared Function AskedToTryAllPortsAgain() As Boolean
+        Return Ui.WaitFor(Function() Ui.Forms.CustomMessageBox.Modal AndAlso Ui.Forms.CustomMessageBox.Line2 = "try all ports again?", 60)
+    End Function
+
     <Fact>
     Public Sub LinkLossBlanksTheRowsAndTheProgramFindsTheInstrumentAgain()
         Assert.True(Ui.WaitFor(Function() Main().ListView1.Items.Count >= 3, 10))
@@ -57,11 +61,22 @@ Public Class ConnectionTests
         Try
             Assert.True(Ui.WaitFor(Function() Main().ToolStripStatusLabel1.Text = "Scuba Not Connected", 20))
             Ui.Run(Sub() Assert.Equal("***", Main().ListView1.Items(1).SubItems(1).Text))
+            ' After five rounds of the ports the user is asked; Cancel stops the search, Auto-Search starts it again.
+            Assert.True(AskedToTryAllPortsAgain())
+            Ui.Run(Sub() Ui.Forms.CustomMessageBox.CanButton.PerformClick())
+            Assert.True(Ui.WaitFor(Function() Not Ui.Forms.CustomMessageBox.Visible AndAlso Main().Enabled), "the prompt did not close")
+            Ui.Run(Sub() Main().Button2.PerformClick())
+            Assert.True(AskedToTryAllPortsAgain())
         Finally
             program.Instrument.Start()
         End Try
+        ' OK tries all ports again.
+        Ui.Run(Sub() Ui.Forms.CustomMessageBox.OKButton.PerformClick())
         Assert.True(Ui.WaitFor(AddressOf Connected, 40), "no rescan after the link came back")
-        Ui.Run(Sub() Ui.Forms.CustomMessageBox.Hide())
+        Ui.Run(Sub()
+                   Ui.Forms.CustomMessageBox.Hide()
+                   Main().Button2.PerformClick()
+               End Sub)
     End Sub
 
     <Fact>
@@ -94,17 +109,27 @@ Public Class ConnectionTests
         Thread.Sleep(4000)
         Assert.InRange(RowCount() - before, 0, 1)
 
-        ' The custom box takes a number on Enter; text that is not a number changes nothing.
-        Dim keyUp = GetType(Global.Manta2_Control_Software.Main).GetMethod("CustomScroll_KeyUp", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        ' The custom box takes a number on Return, which its open menu handles as a dialog key and the
+        ' box then gets as KeyUp; text that is not a number changes nothing. A click in the box empties it.
+        Dim instance = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim typeAndReturn = Sub(text As String)
+                                Main().FileToolStripMenuItem.ShowDropDown()
+                                Main().ScrollIntervalToolStripMenuItem.ShowDropDown()
+                                Main().ScrollIntervalCustom.ShowDropDown()
+                                Main().CustomScroll.Select()
+                                Main().CustomScroll.Text = text
+                                GetType(ToolStripDropDown).GetMethod("ProcessDialogKey", instance).Invoke(Main().ScrollIntervalCustom.DropDown, {Keys.Enter})
+                                GetType(Control).GetMethod("OnKeyUp", instance).Invoke(Main().CustomScroll.TextBox, {New KeyEventArgs(Keys.Enter)})
+                            End Sub
         Ui.Run(Sub()
-                   Main().CustomScroll.Text = "abc"
-                   keyUp.Invoke(Main(), {Main().CustomScroll, New KeyEventArgs(Keys.Enter)})
+                   typeAndReturn("abc")
                    Assert.Equal(5, CInt(Main().savedSettings.ScrollInterval))
-                   Main().CustomScroll.Text = "3"
-                   keyUp.Invoke(Main(), {Main().CustomScroll, New KeyEventArgs(Keys.Enter)})
+                   typeAndReturn("3")
                    Assert.Equal(3, CInt(Main().savedSettings.ScrollInterval))
                    Assert.Equal("3 seconds", Main().CustomScroll.Text)
                    Assert.True(Main().ScrollIntervalCustom.Checked)
+                   GetType(Control).GetMethod("OnClick", instance).Invoke(Main().CustomScroll.TextBox, {EventArgs.Empty})
+                   Assert.Equal("", Main().CustomScroll.Text)
                End Sub)
         Assert.True(Ui.WaitFor(Function() program.ReceivedSince(mark).Contains("< scroll -on -t 3"), 5))
 

@@ -43,11 +43,15 @@ Public Class FilesTests
         Assert.True(Ui.WaitFor(Function() Not f.Visible AndAlso Not f.Modal))
     End Sub
 
-    ''' <summary>Types a full path into the open file dialog and saves.</summary>
+    ''' <summary>Types a full path into the open file dialog and saves; with no path, cancels.</summary>
     Private Sub SaveAs(ByVal dialog As FileDialog, ByVal file As String, Optional ByVal overwrite As Boolean = False)
         Dim field = Function(t As Type, n As String) t.GetField(n, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dialog)
         Assert.True(Ui.WaitFor(Function() CType(field(GetType(CommonDialog), "form"), Form).Visible), "no file dialog")
         Threading.Thread.Sleep(1000) ' the dialog fills its name box after it shows
+        If file Is Nothing Then
+            Ui.Post(Sub() CType(field(GetType(FileDialog), "cancelButton"), Button).PerformClick())
+            Return
+        End If
         Ui.Run(Sub() CType(field(GetType(FileDialog), "fileNameComboBox"), ComboBox).Text = file)
         Ui.Post(Sub() CType(field(GetType(FileDialog), "openSaveButton"), Button).PerformClick())
         If overwrite Then Press("MessageBoxForm", "OK")
@@ -68,14 +72,13 @@ Public Class FilesTests
         fx.Instrument.Answer("log -on -sec -i 1 -f T3.LOG") ' a second file, with rows
         Ui.WaitFor(Function() Not fx.Instrument.Answer("dir").Contains("T3.LOG,0"), 5)
         fx.Instrument.Answer("log -off -min -i 15 -f 5678L.log")
-        Ui.Post(Sub() Main.ManageMantaFilesToolStripMenuItem.PerformClick())
+        ' Export all files: the list comes, every file is selected and each is saved where the user says.
+        Ui.Post(Sub() Main.ExportAllFilesToolStripMenuItem.PerformClick())
         Dim form = Ui.OpenWindow(Of FileForm)()
         Try
             Assert.True(Ui.WaitFor(Function() Table(form.ListView1).Contains("|T3.LOG,")), "T3.LOG not listed")
             Assert.False(fx.Instrument.IsScrolling)
             Dim all = Ui.Run(Function() form.ListView1.Items.Cast(Of ListViewItem)().Select(Function(i) i.Text).ToArray())
-            Ui.Run(Sub() form.Button1.PerformClick())
-            Ui.Run(Sub() form.Button2.PerformClick())
             For Each name In all
                 SaveAs(Main.SaveFileDialog1, dir & "/" & name & ".csv")
                 Assert.True(Ui.WaitFor(Function() File.Exists(dir & "/" & name & ".csv")), name)
@@ -85,6 +88,21 @@ Public Class FilesTests
                 Assert.Equal(name & vbCrLf & fx.Instrument.Answer("getfile " & name).Replace("*>", "").Trim(), File.ReadAllText(dir & "/" & name & ".csv"))
             Next
             Assert.Equal(dir, Main.savedSettings.exportFolderLocation)
+            Ui.Run(Sub() form.Button6.PerformClick())
+            Assert.True(Ui.WaitFor(Function() fx.Instrument.IsScrolling AndAlso Main.commandsToExecute = ""), "no scrolling")
+
+            Ui.Post(Sub() Main.ManageMantaFilesToolStripMenuItem.PerformClick())
+            form = Ui.OpenWindow(Of FileForm)()
+            Assert.True(Ui.WaitFor(Function() Not fx.Instrument.IsScrolling AndAlso Main.commandsToExecute = ""), "no list")
+            ' An export cancelled in the save dialog leaves nothing for the next one.
+            SelectOnly(form, "5678L.log")
+            Ui.Run(Sub() form.Button2.PerformClick())
+            SaveAs(Main.SaveFileDialog1, Nothing)
+            Assert.True(Ui.WaitFor(Function() Not Main.receivingFiles))
+            Ui.Run(Sub() form.Button2.PerformClick())
+            SaveAs(Main.SaveFileDialog1, dir & "/again.csv")
+            Press("MessageBoxForm", "OK")
+            Assert.Equal(File.ReadAllText(dir & "/5678L.log.csv"), File.ReadAllText(dir & "/again.csv"))
 
             SelectOnly(form, "5678L.log")
             Ui.Run(Sub() form.Button3.PerformClick())

@@ -87,6 +87,11 @@ Public Class LoggingAndSettingsTests
         Assert.True(Ui.Run(Function() d.Visible))
         Enter(d.Cancel)
         SetLogging(Function(s) s.RadioButton5min, "t4.log", "5 min")
+        d = Open(Of LoggingSetup)(M.LoggingIntervalToolStripMenuItem)
+        Enter(d.RadioButtonCustom, d.TextBox1, "90")
+        Enter(d.OK)
+        Assert.True(Ui.WaitFor(Function() M.ToolStripStatusLabel4.Text = "| Log Interval: 1 hr 30 min"))
+        Idle()
         SetLogging(Function(s) s.RadioButton15min, "5678L.log", "15 min")
     End Sub
 

@@ -92,8 +92,10 @@ Public Class SensorsCalibrationTests
         Assert.True(Ui.WaitFor(Function() form.values.Count >= 3, 10))
         Press(form, "OK")
         Assert.True(Ui.WaitFor(Function() form.successfulYet, 10))
+        Assert.EndsWith("Done", Ui.Run(Function() form.TextBox1.Text.TrimEnd()))
         Assert.Contains(",pH_units,", fixture.Instrument.Answer("getfile CAL.LOG"))
-        Ui.Run(Sub() form.Close())
+        Press(form, "Quit")
+        Assert.False(Ui.Run(Function() form.Visible))
         Assert.True(Settled())
     End Sub
 
@@ -104,7 +106,6 @@ Public Class SensorsCalibrationTests
         Assert.True(Ui.WaitFor(Function() Ui.Forms.CustomMessageBox.Visible AndAlso Ui.Forms.CustomMessageBox.Line1 = "Calibration Failed.", 5))
         Assert.False(Ui.Run(Function() form.successfulYet))
         Press(form, "Quit")
-        Ui.Run(Sub() form.Close())
         Assert.True(Settled())
 
         Ui.Post(Sub() Ui.Forms.Main.Calibrate_Click(New ToolStripMenuItem("No such"), EventArgs.Empty))
