@@ -296,6 +296,12 @@ Partial Class Main
         Me.LogoBox.Name = "LogoBox"
         Me.LogoBox.TabStop = False
         '
+        'SetupToolStripMenuItem
+        '
+        ' Set up before MenuStrip1 takes it: Mono takes an item's shortcut only when it has one as it is added.
+        resources.ApplyResources(Me.SetupToolStripMenuItem, "SetupToolStripMenuItem")
+        Me.SetupToolStripMenuItem.Name = "SetupToolStripMenuItem"
+        '
         'MenuStrip1
         '
         resources.ApplyResources(Me.MenuStrip1, "MenuStrip1")
@@ -642,11 +648,6 @@ Partial Class Main
         '
         resources.ApplyResources(Me.CommandPromptToolStripMenuItem, "CommandPromptToolStripMenuItem")
         Me.CommandPromptToolStripMenuItem.Name = "CommandPromptToolStripMenuItem"
-        '
-        'SetupToolStripMenuItem
-        '
-        resources.ApplyResources(Me.SetupToolStripMenuItem, "SetupToolStripMenuItem")
-        Me.SetupToolStripMenuItem.Name = "SetupToolStripMenuItem"
         '
         'DebugToolStripMenuItem
         '

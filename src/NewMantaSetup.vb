@@ -209,7 +209,7 @@ Public Class NewMantaSetup
 
         'This iterates over all the controls on the form and looks for the text boxes created to capture SNs
         For Each conn In Me.Controls
-            If conn.Name.Contains("TextBoxTapWaterBdSer") Then
+            If conn.Name.Contains("TextBoxParam") Then
                 'Try to pull the tag apart, the left of the ":" signifies the parameter position and the right of 
                 'the colon signifies the sensor position
                 If conn.Tag Is Nothing Then
@@ -231,9 +231,9 @@ Public Class NewMantaSetup
                     Continue For
                 End If
                 If conn.Name.Length > 12 Then
-                    ' Example: a name ending "...TapWaterBdSerTurb" gives "terBdSerTurb" from
-                    ' index 12, which maps to TurbSN, row 15. Names that match nothing return 100,
-                    ' a row outside the 1 to 34 read back at load.
+                    ' Example: "TextBoxParamTURB" gives "TURB" from index 12, the length of
+                    ' "TextBoxParam", which maps to TurbSN, row 15. Names that match nothing return
+                    ' 100, a row outside the 1 to 34 read back at load.
                     row = findFieldRow(conn.Name.Substring(12))
                     xlWorkSheet.Cells(row, "aa") = conn.Text
                     'Like above, this may be a problem using DO as a parameter rather than a serial number
@@ -474,9 +474,8 @@ Public Class NewMantaSetup
             TextBox15.Text = fieldValues(FieldNames.Cust)
             TextBox1.Text = fieldValues(FieldNames.SO)
             TextBox2.Text = fieldValues(FieldNames.SN)
-            ' Assigning the enum to a String stores its number, "2", so from here on Paint keeps
-            ' the form at full height whenever the serial number contains a 2.
-            paramsSet = FieldNames.SN
+            ' From here on Paint keeps the form at full height for the loaded serial.
+            paramsSet = TextBox2.Text
             TextBox5.Text = fieldValues(FieldNames.Model)
             TextBox3.Text = fieldValues(FieldNames.BP)
             ' The stored log name is applied after TextBox2, so it replaces the name
@@ -581,6 +580,8 @@ Public Class NewMantaSetup
     Private Sub Button11_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button11.Click
         'close the excel file and write the summary row into the master file
         Main.commandsToExecute = ""
+        ' With no command pending, the comment box goes to the Comments sheet.
+        AppendLogFiles(TextBox13.Text)
         Dim temp As String, smon As String, spar1 As String
 
         Try

@@ -35,20 +35,32 @@ Public Class CheckoutSheetTests
         End Using
     End Function
 
-    ''' <summary>Opens the sheet from the Setup menu on fresh workbooks of serial 12345678. The
+    ''' <summary>Opens the sheet from the Setup menu on fresh workbooks of the connected serial. The
     ''' tap-water rows come with the "p" of an opening that does not expand the sheet first.</summary>
-    Private Sub OpenSheet(Optional ByVal rows As Boolean = False)
+    Private Sub OpenSheet(Optional ByVal rows As Boolean = False, Optional ByVal serial As String = "12345678", Optional ByVal byShortcut As Boolean = False)
         For tries = 1 To If(rows, 2, 1)
             If tries = 2 Then CloseSheet()
-            MakeBook("5678.xls", 26, {"SO-4711", "12345678", "Manta+35", "760", "5678L.log"}, "Setup", "Tank Log", "Cal Log", "Comments", "Sensor Pic")
+            MakeBook(serial.Substring(4) & ".xls", 26, {"SO-4711", serial, "Manta+35", "760", "5678L.log"}, "Setup", "Tank Log", "Cal Log", "Comments", "Sensor Pic")
             MakeBook("MasterList.xls", 0, {}, "sheet1")
-            Ui.Post(Sub() Ui.Forms.Main.SetupToolStripMenuItem.PerformClick())
+            Ui.Run(Sub() Ui.Forms.NewMantaSetup.mantaBatch = serial)
+            If byShortcut Then
+                Shortcut(Ui.Forms.Main)
+            Else
+                Ui.Post(Sub() Ui.Forms.Main.SetupToolStripMenuItem.PerformClick())
+            End If
             sheet = Ui.OpenWindow(Of NewMantaSetup)()
             Ui.Run(Sub() sheet.Location = Point.Empty) ' on screen whole, for its screenshots
             Assert.True(Ui.WaitFor(Function() Ui.Forms.Main.commandsToExecute = ""))
             If rows AndAlso TapBox("Temp deg C") IsNot Nothing Then Return
         Next
         Assert.False(rows, "no tap-water rows")
+    End Sub
+
+    ''' <summary>Ctrl+Alt+S typed in a window, as its message loop hands the key to it.</summary>
+    Private Shared Sub Shortcut(ByVal window As Form)
+        Dim keys = Windows.Forms.Keys.Control Or Windows.Forms.Keys.Alt Or Windows.Forms.Keys.S
+        Ui.Post(Sub() GetType(Control).GetMethod("ProcessCmdKey", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).
+                    Invoke(window, {Message.Create(window.Handle, &H100, New IntPtr(Windows.Forms.Keys.S), IntPtr.Zero), keys}))
     End Sub
 
     Private Sub CloseSheet()
@@ -65,12 +77,14 @@ Public Class CheckoutSheetTests
     End Function
 
     <Fact>
-    Public Sub OpeningLoadsColumnAAAndQueuesP()
+    Public Sub OpeningLoadsColumnAAQueuesPAndExpandsForItsSerial()
         Dim mark = fixture.Received.ToString().Length
-        OpenSheet()
+        OpenSheet(serial:="87651357", byShortcut:=True)
         Dim fields = Ui.Run(Function() {sheet.TextBox1.Text, sheet.TextBox5.Text, sheet.TextBox3.Text, sheet.TextBox2.ReadOnly.ToString()})
+        Dim expanded = Ui.WaitFor(Function() sheet.Height = 800, 5)
         CloseSheet()
         Assert.Equal({"SO-4711", "Manta+35", "760", "True"}, fields)
+        Assert.True(expanded, "the sheet stayed collapsed")
         Assert.Contains("< p" & vbLf, fixture.ReceivedSince(mark).Replace(vbCr, ""))
     End Sub
 
@@ -107,7 +121,7 @@ Public Class CheckoutSheetTests
     <Fact>
     Public Sub LimitsWindowCarriesEditedLimitsToTheSheet()
         OpenSheet(True)
-        Ui.Run(Sub() sheet.SetMinMaxToolStripMenuItem.PerformClick())
+        Shortcut(sheet)
         Dim limits = Ui.OpenWindow(Of Min_Max_Setup)()
         Dim turbMin = Ui.Run(Function() limits.Controls.Cast(Of Control)().First(Function(c) c.Name.StartsWith("TextBoxTapWaterMin") AndAlso "Turb NTU".Equals(c.Tag)))
         Ui.Run(Sub()
@@ -138,8 +152,18 @@ Public Class CheckoutSheetTests
     Public Sub SaveWritesColumnAAAndProgramsTheInstrumentUpToRestart()
         OpenSheet(True)
         Dim sensors = fixture.Instrument.Answer("si").Split(CChar(vbLf)).Select(Function(l) l.Trim().Split(","c)).Where(Function(f) f.Length = 7).ToArray()
+        ' The Sensors & Parameter List step makes a box for each serialized sensor's serial.
+        Ui.Post(Sub() sheet.Button12.PerformClick())
+        Dim info = Ui.OpenWindow(Of SensorInfo)()
+        Ui.Run(Sub() info.OKbutton.PerformClick())
+        Assert.True(Ui.WaitFor(Function() Ui.Forms.Main.commandsToExecute = "" AndAlso fixture.Instrument.IsScrolling, 30))
         Dim mark = fixture.Received.ToString().Length
         Ui.Run(Sub()
+                   For Each box In sheet.Controls.Cast(Of Control)().Where(Function(c) c.Name.StartsWith("TextBoxParam"))
+                       box.Text = If(box.Name.EndsWith("TURB"), "TB-0999", If(box.Name.EndsWith("HDO"), "HDO-0555", "DP-0777"))
+                   Next
+                   sheet.DOHeatNo.Text = "H-12"
+                   sheet.DOCapNo.Text = "C-34"
                    sheet.TextBox1.Text = "SO-9"
                    sheet.Button3.PerformClick()
                End Sub)
@@ -164,10 +188,13 @@ Public Class CheckoutSheetTests
         CloseSheet()
         Dim setup = Book("5678.xls").GetSheet("Setup")
         Assert.True(restart)
-        Assert.Contains("< bp 760|< wconfig|< log -f 5678L.log|< wconfig|< pt 1|< se 0|< sn 12345678|< cf w|< exit|< pt 2|", sent)
-        Assert.EndsWith("|< pt 7|< se 0|< sn 12345678|< cf w|< exit|< exit|", sent)
+        ' Each sensor's port with its typed serial; depth is left out.
+        Assert.Contains("< bp 760|< wconfig|< log -f 5678L.log|< wconfig|< pt 4|< se 0|< sn HDO-0555|< cf w|", sent)
+        Assert.EndsWith("|< exit|< pt 5|< se 0|< sn TB-0999|< cf w|< exit|< exit|", sent)
+        Assert.DoesNotContain("< pt 6|", sent)
         Assert.Equal("SO-9", setup.GetRow(0).GetCell(26).StringCellValue)
-        Assert.Equal("12345678", setup.GetRow(14).GetCell(26).StringCellValue) ' TurbSN
+        Dim rows = Enumerable.Range(10, 5).Select(Function(r) setup.GetRow(r).GetCell(26).StringCellValue).ToArray()
+        Assert.Equal({"DP-0777", "H-12", "C-34", "HDO-0555", "TB-0999"}, rows) ' DepthSN to TurbSN
         Assert.Equal(1, CType(setup.DrawingPatriarch, HSSFPatriarch).Children.Count)
     End Sub
 
@@ -189,13 +216,18 @@ Public Class CheckoutSheetTests
         OpenSheet()
         MakeBook("MasterList.xls", 0, {"SN", "00001111"}, "sheet1")
         Ui.Run(Sub()
+                   sheet.TextBox16.Text = "JD"
                    sheet.TextBox19.Text = "12/20/26"
+                   sheet.TextBox13.Text = "Checked" & vbCrLf & "Ship it"
                    sheet.Button11.PerformClick()
                End Sub)
         Assert.False(Ui.Run(Function() sheet.Visible))
         Assert.True(Ui.WaitFor(Function() Not sheet.Modal))
         Dim row = Book("MasterList.xls").GetSheet("sheet1").GetRow(2)
         Assert.Equal({"12345678", "SO-4711", "Manta+35", "12/20/26"}, Enumerable.Range(0, 4).Select(Function(i) row.GetCell(i).StringCellValue).ToArray())
+        Dim comments = Book("5678.xls").GetSheet("Comments")
+        Dim cells = Enumerable.Range(0, 4).Select(Function(r) comments.GetRow(r).Cells.Select(Function(c) c.StringCellValue.TrimEnd()))
+        Assert.Equal({"Sales Check Name|JD", "Shipped Date|12/20/26", "Checked", "Ship it"}, cells.Select(Function(c) String.Join("|", c)).ToArray())
     End Sub
 
     <Fact>
