@@ -179,8 +179,6 @@ Partial Public Class Main
         commandsToExecute = "scroll -off|dir"
         SendSerialData(commandsToExecute.Substring(0, commandsToExecute.IndexOf("|")))
         FileForm.ShowDialog()
-        FileForm.exportAll = False
-        FileForm.alreadyShowing = False
         fileFormShowing = False
         TurnOnScrolling()
     End Sub

@@ -102,9 +102,11 @@ Partial Public Class Main
     Private Sub ExportAllFiles_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ExportAllFilesToolStripMenuItem.Click
         Try
             FileForm.exportAll = True
+            FileForm.alreadyShowing = False
             ' The listing is rebuilt even when unchanged; the automatic export starts on it.
             lastdir = ""
             Me.showFileForm()
+            FileForm.exportAll = False
         Catch ex As Exception
             Me.HandleError(Me.Name, ex, LOGASEVENT)
         End Try
