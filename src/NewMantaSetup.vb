@@ -294,8 +294,8 @@ Public Class NewMantaSetup
                 MessageBox.Show("File Not Found")
                 Exit Sub
             End If
-            ' Any text containing "od" anywhere, case-sensitive, is dropped without a message.
-            If filestr.Contains("od") Then
+            ' A "gf" reply containing "od", case-sensitive, is dropped without a message.
+            If Main.commandsToExecute.StartsWith("gf ") AndAlso filestr.Contains("od") Then
                 'this is a soft error
                 Exit Sub
             End If

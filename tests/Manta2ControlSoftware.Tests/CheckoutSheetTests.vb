@@ -218,7 +218,7 @@ Public Class CheckoutSheetTests
         Ui.Run(Sub()
                    sheet.TextBox16.Text = "JD"
                    sheet.TextBox19.Text = "12/20/26"
-                   sheet.TextBox13.Text = "Checked" & vbCrLf & "Ship it"
+                   sheet.TextBox13.Text = "Good unit, all green" & vbCrLf & "DO cap replaced"
                    sheet.Button11.PerformClick()
                End Sub)
         Assert.False(Ui.Run(Function() sheet.Visible))
@@ -227,7 +227,7 @@ Public Class CheckoutSheetTests
         Assert.Equal({"12345678", "SO-4711", "Manta+35", "12/20/26"}, Enumerable.Range(0, 4).Select(Function(i) row.GetCell(i).StringCellValue).ToArray())
         Dim comments = Book("5678.xls").GetSheet("Comments")
         Dim cells = Enumerable.Range(0, 4).Select(Function(r) comments.GetRow(r).Cells.Select(Function(c) c.StringCellValue.TrimEnd()))
-        Assert.Equal({"Sales Check Name|JD", "Shipped Date|12/20/26", "Checked", "Ship it"}, cells.Select(Function(c) String.Join("|", c)).ToArray())
+        Assert.Equal({"Sales Check Name|JD", "Shipped Date|12/20/26", "Good unit, all green", "DO cap replaced"}, cells.Select(Function(c) String.Join("|", c)).ToArray())
     End Sub
 
     <Fact>
