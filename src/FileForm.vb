@@ -97,7 +97,7 @@ Public Class FileForm
       Main.commandsToExecute &= "dir"
       ' Only the first command, up to the first "|", is sent here. The rest of the queue, ending
       ' with "dir", stays in Main.commandsToExecute.
-      Main.SendSerialData(Main.commandsToExecute.Substring(0, Main.commandsToExecute.IndexOf("|")))
+      Main.SendSerialData(Main.commandsToExecute.Split("|"c)(0))
 
     Catch ex As Exception
       Main.HandleError(Me.Name, ex, Main.LOGASEVENT)

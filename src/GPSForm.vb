@@ -16,15 +16,17 @@ Public Class GPSForm
     End Sub
 
     Private Sub RadioButton1_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton1.CheckedChanged
-        RadioButton1.Checked = True
-        RadioButton2.Checked = False
-        DegDec = False
+        If RadioButton1.Checked Then
+            RadioButton2.Checked = False
+            DegDec = False
+        End If
     End Sub
 
     Private Sub RadioButton2_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles RadioButton2.CheckedChanged
-        RadioButton1.Checked = False
-        RadioButton2.Checked = True
-        DegDec = True
+        If RadioButton2.Checked Then
+            RadioButton1.Checked = False
+            DegDec = True
+        End If
     End Sub
 
 End Class

@@ -30,14 +30,14 @@ Public Class Graph
         ' Horizontal pixels per point, e.g. 140 / 100 = 1.4.
         scaledSpacing = GraphPicture1.Width / NUMOFPOINTS
 
-        ' The current reading is taken from just before Graphs.currentStart, or index 0 when it is
-        ' 0. The range starts at that value plus or minus scalingFactor.
+        ' The current reading is taken from just before Graphs.currentStart, or the last index when
+        ' it is 0. The range starts at that value plus or minus scalingFactor.
         If Graphs.currentStart > 0 Then
             maxHeight = dataSet(Graphs.currentStart - 1) + scalingFactor
             minHeight = dataSet(Graphs.currentStart - 1) - scalingFactor
         Else
-            maxHeight = dataSet(Graphs.currentStart) + scalingFactor
-            minHeight = dataSet(Graphs.currentStart) - scalingFactor
+            maxHeight = dataSet(NUMOFPOINTS) + scalingFactor
+            minHeight = dataSet(NUMOFPOINTS) - scalingFactor
         End If
         Me.GraphSensorType.Text = sensorTitle
         Dim formGraphics As System.Drawing.Graphics = Me.CreateGraphics()
@@ -50,7 +50,7 @@ Public Class Graph
             j = Graphs.currentStart - 1
 
         Else
-            j = NUMOFPOINTS - 1
+            j = NUMOFPOINTS
         End If
         ' With fewer than two readings nothing is drawn and the labels keep their old text.
         If j > 0 Then
@@ -69,7 +69,7 @@ Public Class Graph
 
             If Graphs.graphArrayFull Then
                 If Graphs.currentStart = 0 Then
-                    For i2 = 1 To NUMOFPOINTS - 1
+                    For i2 = 1 To NUMOFPOINTS
                         ' The value becomes a fraction of the span, measured up from the bottom
                         ' edge. For example, 11 gives 0.5, so 117 - 44.5 - 1 = 71.5.
                         scalePoint = ((dataSet(i2 - 1) - minHeight) / scalingFactor2)
@@ -84,14 +84,14 @@ Public Class Graph
                     Next i2
                 Else
 
-                    ' Draws the part from currentStart to the end first. The loop below continues
-                    ' from the array start, so the newest reading ends up on the right.
-                    For i2 = Graphs.currentStart To NUMOFPOINTS - 1
+                    ' Draws the part from currentStart to the end first, and on to index 0. The loop
+                    ' below continues from the array start, so the newest reading ends up on the right.
+                    For i2 = Graphs.currentStart + 1 To NUMOFPOINTS + 1
                         'counts through the array, using each datapoint as a (Y) location on the chart
 
                         scalePoint = ((dataSet(i2 - 1) - minHeight) / scalingFactor2)
                         scalePoint = GraphPicture1.Bottom - (scalePoint * GraphPicture1.Height) - 1
-                        curPoint = ((dataSet(i2) - minHeight) / scalingFactor2)
+                        curPoint = ((dataSet(i2 Mod (NUMOFPOINTS + 1)) - minHeight) / scalingFactor2)
                         curPoint = GraphPicture1.Bottom - (curPoint * GraphPicture1.Height) - 1
                         'Draws the line using the graph points calculated and sent here via dataset and points.
                         formGraphics.DrawLine(myPen, CSng(i1), CSng(scalePoint), CSng(i1 + scaledSpacing), CSng(curPoint))
@@ -99,7 +99,7 @@ Public Class Graph
                     Next i2
                 End If
             End If
-            For i2 = 1 To Graphs.currentStart - 2
+            For i2 = 0 To Graphs.currentStart - 2
 
                 scalePoint = ((dataSet(i2) - minHeight) / scalingFactor2)
                 scalePoint = GraphPicture1.Bottom - (scalePoint * GraphPicture1.Height) - 1
@@ -117,11 +117,16 @@ Public Class Graph
                 GraphMinLabel.Text = graphScale(minHeight)
             Else
                 GraphMaxLabel.Text = graphScale(maxHeight)
-                GraphCurLabel.Text = graphScale(dataSet(Graphs.currentStart))
+                GraphCurLabel.Text = graphScale(dataSet(NUMOFPOINTS))
                 GraphMinLabel.Text = graphScale(minHeight)
             End If
 
         End If
+        formGraphics.Dispose()
+        myPen.Dispose()
+        myPen2.Dispose()
+        myPen3.Dispose()
+        myBrush1.Dispose()
     End Sub
 
     ''' <summary>

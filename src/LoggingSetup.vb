@@ -90,7 +90,7 @@ Public Class LoggingSetup
     Try
       ' Text that does not parse or does not fit throws and is reported by the Catch.
       Dim val As UShort = Convert.ToInt16(Interval)
-      If (TextBox1.Text.IndexOfAny(CType("s", Char())) <> -1) And Not Main.canLogInSeconds Then
+      If RadioButtonCustom.Checked And (TextBox1.Text.IndexOfAny(CType("s", Char())) <> -1) And Not Main.canLogInSeconds Then
         MessageBox.Show("This manta version does not support seconds.")
         TextBox1.Focus()
         Exit Sub

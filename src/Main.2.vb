@@ -340,7 +340,9 @@ Partial Public Class Main
                                                 CustomMessageBox.autoClose = False
                                                 If CustomMessageBox.ShowDialog = Windows.Forms.DialogResult.Cancel Then
                                                     commandsToExecute = ""
-
+                                                Else
+                                                    ' The next reading is taken as the snapshot.
+                                                    commandsToExecute = "snapshot"
                                                 End If
                                                 Exit Sub
                                             End Try
@@ -670,8 +672,8 @@ Partial Public Class Main
                         End If
                     End If
                     If indexOfNewline <= ReceivedString.Length And ReceivedString.Length Then
-                        ' Removes the line together with its CR.
-                        ReceivedString = ReceivedString.Remove(0, indexOfNewline + 1)
+                        ' Removes the line together with its CR, if one has arrived.
+                        ReceivedString = ReceivedString.Remove(0, Math.Min(indexOfNewline + 1, ReceivedString.Length))
 
                     End If
                     If ReceivedString.Length > 0 Then

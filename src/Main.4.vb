@@ -319,8 +319,8 @@ Partial Public Class Main
                         Else
                             ' Nothing is rebuilt when the listing equals the last one processed or
                             ' has 7 characters or fewer. lastdir is set before the lists are
-                            ' filled. If filling throws and "dir" is resent, an identical listing
-                            ' is then skipped.
+                            ' filled and cleared again if filling throws, so the resent "dir"
+                            ' fills them.
                             If (String.Compare(responseFromLastCommand, lastdir) <> 0) And (responseFromLastCommand.Length > 7) Then
                                 lastdir = responseFromLastCommand
                                 FileForm.InitFileList()
@@ -358,6 +358,7 @@ Partial Public Class Main
                             commandsToExecute = ""
                         End If
                     Catch ex As Exception
+                        lastdir = ""
                         HandleError("dir", ex, TRACEONLY)
                     End Try
 
@@ -393,7 +394,7 @@ Partial Public Class Main
                                 If Not (sensor.IndexOf("ensor") <> -1 Or sensor.IndexOf(">") <> -1 Or sensor.IndexOf("PH") <> -1 Or sensor.IndexOf("COND") <> -1) Then
 
                                     Dim commas As String() = sensor.Split(",")
-                                    If commas.Length >= 5 Then
+                                    If commas.Length >= 6 Then
                                         ' An ORP sensor fills the fixed fields on the setup screen
                                         ' instead of getting a menu item or a parameter box.
                                         If sensor.Contains("ORP") Then
@@ -461,7 +462,7 @@ Partial Public Class Main
                                                         ' A DO sensor takes three grid cells: its parameter
                                                         ' box, then the heat number and the cap number. Each
                                                         ' cell advances the grid by the same toggle.
-                                                        If (commas(0).Contains("DO")) Then  'Create text boxes for heat# and cap#
+                                                        If (commas(0).Contains("DO") And Not commas(0).Contains("CDOM")) Then  'Create text boxes for heat# and cap#
                                                             NewMantaSetup.LblDOHeatNo.Width = 90
                                                             NewMantaSetup.LblDOHeatNo.Visible = True
                                                             NewMantaSetup.LblDOHeatNo.Text = commas(0) + " Heat No."
@@ -790,7 +791,7 @@ Partial Public Class Main
                                         Dim BdUni As String = ""
 
                                         For Each Lvi As ListViewItem In SensorInfo.ListView1.Items
-                                            If Lvi.Text = Param And Lvi.SubItems.Count >= 5 Then
+                                            If Lvi.Text = Param And Lvi.SubItems.Count >= 6 Then
                                                 Bdser = Lvi.SubItems(5).Text
                                                 Bdver = Lvi.SubItems(3).Text
                                                 BdUni = Lvi.SubItems(4).Text

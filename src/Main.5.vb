@@ -122,7 +122,7 @@ Partial Public Class Main
             End If
             If (stringOfFilesToGet.Length > 0) Then
                 Dim logFile As String = "" ' get the first file name
-                fileName = ""
+                fileName = savedFileName
                 ' stringOfFilesToGet is a space-separated list of names, and the first name is the
                 ' file whose contents are in fileStr.
                 If stringOfFilesToGet.IndexOf(" ") <> -1 Then
@@ -375,8 +375,9 @@ Partial Public Class Main
                         displayName = displayName + (pcXXKey.GetValue(itemInKey) + ",")
                     End If
                 Next
-
+                pcXXKey.Close()
             Next
+            partnerKey.Close()
             MessageBox.Show("Found " & displayName)
 
         Catch ex As Exception

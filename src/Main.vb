@@ -442,6 +442,7 @@ Partial Public Class Main
                     SerialKey += tempKey.GetValue(tempKeyData) + ","
                 End If
             Next tempKeyData
+            tempKey.Close()
 
             ' If at least one serial port was detected, update
             ' SerialKey and delete any leading/trailing commas.
@@ -454,6 +455,7 @@ Partial Public Class Main
                     MessageBox.Show("Trying ports")
                 End If
 
+                If mantaPort.IsOpen Then mantaPort.Close()
                 mantaPort = New SerialPort
 
                 ' Moves to the port after currentPort. "nextport" on entry picks the first port,
@@ -662,7 +664,7 @@ Partial Public Class Main
                                     rawWrite("")
                                 ElseIf data.IndexOf("OK") <> -1 And calibrationFormShowing Then
                                     rawWrite("Y")
-                                ElseIf data.IndexOf("Quit") <> -1 Or data.IndexOf("Sort") <> -1 And calibrationFormShowing Then
+                                ElseIf (data.IndexOf("Quit") <> -1 Or data.IndexOf("Sort") <> -1) And calibrationFormShowing Then
                                     rawWrite("EXIT")
                                 ElseIf (data.IndexOf("rogram") <> -1 Or data.IndexOf("ROGRAM") <> -1) Then
                                     programmingMode = True
@@ -698,11 +700,15 @@ Partial Public Class Main
                 End If
             End If
         Catch ex As TimeoutException
-            If mantaPort.IsOpen Then
-                mantaPort.Dispose()
-                mantaPort = New IO.Ports.SerialPort
-                mantaPort.Open()
-            End If
+            ' The same port is closed and opened again, keeping its name, speed and handler.
+            Try
+                If mantaPort.IsOpen Then
+                    mantaPort.Close()
+                    mantaPort.Open()
+                End If
+            Catch ex2 As Exception
+                Me.HandleError(Me.Name, ex2, TRACEONLY)
+            End Try
         Catch ex As Exception
             Me.HandleError(Me.Name, ex, TRACEONLY)
         End Try

@@ -82,7 +82,7 @@ Public Class NewMantaSetup
     End Sub
     Public Function findSensorParam(ByVal val1 As String) As String
         'maps a control name to its parameter code
-        If (val1.Contains("DO")) Then Return ("DO")
+        If (val1.Contains("DO") And Not val1.Contains("CDOM")) Then Return ("DO")
         If (val1.Contains("Turb")) Then Return ("TURB")
         If (val1.Contains("Depth")) Then Return ("DPTH")
         If (val1.Contains("CO2")) Then Return ("CO2")
@@ -111,7 +111,7 @@ Public Class NewMantaSetup
     ''' before Chl and bgm before bg_.
     ''' </summary>
     Public Function findFieldRow(ByVal val1 As String)
-        If (val1.Contains("DO")) Then Return (FieldNames.DOSN)
+        If (val1.Contains("DO") And Not val1.Contains("CDOM")) Then Return (FieldNames.DOSN)
         If (val1.Contains("Turb") Or val1.Contains("TURB")) Then Return (FieldNames.TurbSN)
         If (val1.Contains("Depth") Or val1.Contains("DPTH")) Then Return (FieldNames.DepthSN)
         If (val1.Contains("CO2")) Then Return (FieldNames.CO2SN)
@@ -172,6 +172,7 @@ Public Class NewMantaSetup
             MessageBox.Show("Excel is not properly installed!!")
             Exit Sub
         End If
+        xlApp = New Microsoft.Office.Interop.Excel.Application
         xlWorkBook = xlApp.Workbooks.Open(SetupFileDir & SetupFileName)
 
         ' A new workbook still has "sheet1" and it is renamed here. A reopened one already has
@@ -237,7 +238,7 @@ Public Class NewMantaSetup
                     row = findFieldRow(conn.Name.Substring(12))
                     xlWorkSheet.Cells(row, "aa") = conn.Text
                     'Like above, this may be a problem using DO as a parameter rather than a serial number
-                    If conn.Name.Substring(12).Contains("DO") Then
+                    If conn.Name.Substring(12).Contains("DO") And Not conn.Name.Contains("CDOM") Then
                         xlWorkSheet.Cells(FieldNames.DOHeatNo, "aa") = DOHeatNo.Text
                         xlWorkSheet.Cells(FieldNames.DOCapNo, "aa") = DOCapNo.Text
                     End If
@@ -273,6 +274,8 @@ Public Class NewMantaSetup
         ' The picture is placed at 50,50 at two thirds of the form size; a 547 × 776 form gives
         ' about 365 × 517.
         xlWorkSheet.Shapes.AddPicture(SetupFileDir & TextBox3.Text & "_ss.png", Microsoft.Office.Core.MsoTriState.msoFalse, Microsoft.Office.Core.MsoTriState.msoCTrue, 50, 50, Me.Width * 2 / 3, Me.Height * 2 / 3)
+        gPix.Dispose()
+        pic.Dispose()
         ' Close(True) saves the workbook before Excel is told to quit.
         xlWorkBook.Close(True, misValue, misValue)
         xlApp.Quit()
@@ -304,6 +307,7 @@ Public Class NewMantaSetup
             ' line ends.
             Dim lines() As String = Split(filestr, Chr(10)) 'This breaks the gf filestr into lines
 
+            xlApp = New Microsoft.Office.Interop.Excel.Application
             xlWorkBook = xlApp.Workbooks.Open(SetupFileDir & SetupFileName)
             row = 1
             col = 1
@@ -454,6 +458,7 @@ Public Class NewMantaSetup
             If Not My.Computer.FileSystem.FileExists(filePlusDir) Then Exit Sub
 
             Try
+                xlApp = New Microsoft.Office.Interop.Excel.Application
                 xlWorkBook = xlApp.Workbooks.Open(SetupFileDir & SetupFileName)
                 xlWorkSheet = xlWorkBook.Worksheets("Setup")
             Catch ex As Exception
@@ -587,6 +592,7 @@ Public Class NewMantaSetup
         Try
             Dim result As Object = Reflection.Missing.Value
             'write out a screenshot of the window and save the new file
+            xlApp = New Microsoft.Office.Interop.Excel.Application
             xlWorkBook = xlApp.Workbooks.Open(SetupFileDir & SetupFileName)
             Try
                 xlWorkSheet = xlWorkBook.Sheets("sheet1")
@@ -600,6 +606,8 @@ Public Class NewMantaSetup
             gPix.CopyFromScreen(New Point(Me.Left, Me.Top), System.Drawing.Point.Empty, pic.Size)
             pic.Save(SetupFileDir & TextBox3.Text & "_ss.png", System.Drawing.Imaging.ImageFormat.Png)
             xlWorkSheet.Shapes.AddPicture(SetupFileDir & TextBox3.Text & "_ss.png", Microsoft.Office.Core.MsoTriState.msoFalse, Microsoft.Office.Core.MsoTriState.msoCTrue, 50, 50, Me.Width * 2 / 3, Me.Height * 2 / 3)
+            gPix.Dispose()
+            pic.Dispose()
 
             xlWorkBook.Close(True, result, result)
 

@@ -186,38 +186,43 @@ Public Class SSFileForm
         ' the last file read.
         Dim viewFile As New ViewFile
 
-        fileStringContents = ""
-        For Each j In Me.ListView1.SelectedIndices
-            lv = Me.ListView1.Items(j)
-            Name = lv.Text
-            ' An empty name skips reading and keeps the previous contents.
-            If Name.Length > 0 Then
-                SR = New System.IO.StreamReader(Name)
-                fileStringContents = fileStringContents.Replace(vbLf, "")
-                fileStringContents = SR.ReadToEnd
-                SR.Close()
+        Try
+            fileStringContents = ""
+            For Each j In Me.ListView1.SelectedIndices
+                lv = Me.ListView1.Items(j)
+                Name = lv.Text
+                ' An empty name skips reading and keeps the previous contents.
+                If Name.Length > 0 Then
+                    SR = New System.IO.StreamReader(Name)
+                    fileStringContents = SR.ReadToEnd
+                    fileStringContents = fileStringContents.Replace(vbLf, "")
+                    SR.Close()
 
-            End If
+                End If
 
-            viewFile.Visible = True
+                viewFile.Visible = True
 
-            If Name.IndexOf("\") <> -1 Then
-                viewFile.Text = Name.Substring(Name.LastIndexOf("\") + 1)
-            Else
-                viewFile.Text = Name
-            End If
+                If Name.IndexOf("\") <> -1 Then
+                    viewFile.Text = Name.Substring(Name.LastIndexOf("\") + 1)
+                Else
+                    viewFile.Text = Name
+                End If
 
-            ' Text up to and including the first carriage return is dropped. If there is no
-            ' carriage return, IndexOf gives -1, so the whole text stays.
-            If fileStringContents.IndexOf("#DATA") <> -1 Then
-                fileStringContents = fileStringContents.Substring(fileStringContents.IndexOf(ControlChars.Cr) + 1)
-            End If
+                ' Text up to and including the first carriage return is dropped. If there is no
+                ' carriage return, IndexOf gives -1, so the whole text stays.
+                If fileStringContents.IndexOf("#DATA") <> -1 Then
+                    fileStringContents = fileStringContents.Substring(fileStringContents.IndexOf(ControlChars.Cr) + 1)
+                End If
 
-            viewFile.FillListView(fileStringContents)
+                viewFile.FillListView(fileStringContents)
 
-            viewFile.Show()
+                viewFile.Show()
 
-        Next
+            Next
+
+        Catch ex As Exception
+            Main.HandleError(Me.Name, ex, Main.LOGASEVENT)
+        End Try
     End Sub
 
 

@@ -175,7 +175,7 @@ Public Class SensorInfo
                         End If
                     ElseIf paramSensors(0) = localParams(i + 1) Then
                         paramPutIn = True
-                        If paramsPutIn.IndexOf(localParams(i)) = -1 Then
+                        If ("," & paramsPutIn).IndexOf("," & localParams(i) & ",") = -1 Then
                             paramsPutIn += localParams(i) & ","
                             newItem = New ListViewItem({localParams(i), paramSensors(0), paramSensors(4), paramSensors(6), paramSensors(5), paramSensors(1)})
                             ListView1.Items.Add(newItem)
@@ -190,10 +190,9 @@ Public Class SensorInfo
                 End If
                 paramsIndex = paramsIndex + 1
             End While
-            ' The trailing empty element falls on an even index, but StartsWith("") is always
-            ' True, so it is skipped.
+            ' Whole names are compared, each listed name being followed by a comma.
             For i = 0 To localParams.Length - 1 Step 2 'did they put in missing paramaters?
-                If Not paramsPutIn.StartsWith(localParams(i)) And paramsPutIn.IndexOf("," + localParams(i)) = -1 Then
+                If ("," & paramsPutIn).IndexOf("," & localParams(i) & ",") = -1 Then
                     paramsPutIn += localParams(i) + ","
                     Dim newItem As ListViewItem = New ListViewItem({localParams(i), "none"})
                     ListView1.Items.Add(newItem)

@@ -20,17 +20,21 @@ Namespace Microsoft.Office.Interop.Excel
 
     Public Class Application
         Public ReadOnly Property Workbooks As New Workbooks
-        ' Releases every open workbook without saving; the Application stays usable.
+        ' Releases every open workbook without saving and ends this Application, as Excel's own
+        ' process ends: opening a workbook through it afterwards throws.
         Public Sub Quit()
             For Each wb In Workbooks.OpenBooks.ToArray()
                 wb.Close(False)
             Next
+            Workbooks.Quitted = True
         End Sub
     End Class
 
     Public Class Workbooks
         Friend ReadOnly OpenBooks As New List(Of Workbook)
+        Friend Quitted As Boolean
         Public Function Open(ByVal path As String) As Workbook
+            If Quitted Then Throw New System.Runtime.InteropServices.COMException("The application has quit.")
             Dim wb As New Workbook(Me, path)
             OpenBooks.Add(wb)
             Return wb

@@ -165,7 +165,10 @@ Public Class CheckoutSheetTests
                    sheet.DOHeatNo.Text = "H-12"
                    sheet.DOCapNo.Text = "C-34"
                    sheet.TextBox1.Text = "SO-9"
+                   ' A CDOM board's serial has its own row, not the DO one.
+                   sheet.Controls.Add(New TextBox With {.Name = "TextBoxParamCDOM", .Text = "CD-0888"})
                    sheet.Button3.PerformClick()
+                   sheet.Controls.RemoveByKey("TextBoxParamCDOM")
                End Sub)
         ' The last step would restart the program: the test takes it off the queue.
         Dim restart = Ui.WaitFor(Function()
@@ -195,6 +198,7 @@ Public Class CheckoutSheetTests
         Assert.Equal("SO-9", setup.GetRow(0).GetCell(26).StringCellValue)
         Dim rows = Enumerable.Range(10, 5).Select(Function(r) setup.GetRow(r).GetCell(26).StringCellValue).ToArray()
         Assert.Equal({"DP-0777", "H-12", "C-34", "HDO-0555", "TB-0999"}, rows) ' DepthSN to TurbSN
+        Assert.Equal("CD-0888", setup.GetRow(NewMantaSetup.FieldNames.CDOMSN - 1).GetCell(26).StringCellValue)
         Assert.Equal(1, CType(setup.DrawingPatriarch, HSSFPatriarch).Children.Count)
     End Sub
 

@@ -48,6 +48,17 @@ Public Class ConnectionTests
                    Assert.Equal(Main().ListView1.Columns.Count - 1, newest.SubItems.Count)
                    Assert.Matches("^\d\d/\d\d/\d\d$", newest.Text)
                End Sub)
+        ' A prompt that arrives before its CR is taken as a line, and the keep-alive goes on.
+        Ui.Run(Sub()
+                   Dim field = Function(name As String) GetType(Global.Manta2_Control_Software.Main).GetField(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+                   field("ReceivedString").SetValue(Main(), "")
+                   Main().usingBT = 1
+                   Main().fromBT = "*>"
+                   Main().updateTextBox()
+                   Main().usingBT = 0
+                   Main().fromBT = ""
+                   Assert.True(CType(field("_keepAliveTimer").GetValue(Main()), Windows.Forms.Timer).Enabled)
+               End Sub)
     End Sub
 
     Private Shared Function AskedToTryAllPortsAgain() As Boolean
@@ -199,10 +210,44 @@ Public Class ConnectionTests
                    Dim newest = Main().ListView2.Items(0)
                    Dim last = If(graphs.currentStart = 0, graphs.GraphArray(0).NUMOFPOINTS, graphs.currentStart - 1)
                    Assert.Equal(Decimal.Parse(newest.SubItems(3).Text, Globalization.CultureInfo.InvariantCulture), graphs.GraphArray(1).dataSet(last))
+                   ' Four points to the width. Not yet full, the curve starts at the first reading;
+                   ' full, it runs from the oldest over the wrap to the newest, which the label shows.
+                   Dim g = graphs.GraphArray(0)
+                   Dim kept = {graphs.currentStart, If(graphs.graphArrayFull, 1, 0)}
+                   Dim keptData = CType(g.dataSet.Clone(), Decimal())
+                   g.NUMOFPOINTS = 4
+                   For i = 0 To 4
+                       g.dataSet(i) = 10 + i
+                   Next
+                   Dim drawn = Function(first As Integer, full As Boolean, segment As Double) As Boolean
+                                   graphs.currentStart = first
+                                   graphs.graphArrayFull = full
+                                   g.Refresh()
+                                   Return Inked(g, segment)
+                               End Function
+                   Dim seen = {drawn(3, False, 1.5), drawn(3, False, 2.5), drawn(2, True, 3.5), drawn(0, True, 3.5)}
+                   Dim current = g.GraphCurLabel.Text
+                   g.NUMOFPOINTS = 100
+                   keptData.CopyTo(g.dataSet, 0)
+                   graphs.currentStart = kept(0)
+                   graphs.graphArrayFull = kept(1) = 1
+                   Assert.Equal({True, False, True, True}, seen)
+                   Assert.Equal(14, Val(current))
                    graphs.Close()
                    Assert.False(graphs.Visible)
                End Sub)
     End Sub
+
+    ''' <summary>Whether the graph shows a drawn (dark) pixel in its plot, at that many point spacings from its left.</summary>
+    Private Shared Function Inked(ByVal g As Global.Manta2_Control_Software.Graph, ByVal spacings As Double) As Boolean
+        Dim plot = g.GraphPicture1.Bounds
+        Using shot As New Drawing.Bitmap(1, plot.Height)
+            Using screen = Drawing.Graphics.FromImage(shot)
+                screen.CopyFromScreen(g.PointToScreen(New Drawing.Point(CInt(plot.Left + spacings * plot.Width / g.NUMOFPOINTS), plot.Top)), Drawing.Point.Empty, shot.Size)
+            End Using
+            Return Enumerable.Range(0, plot.Height).Any(Function(y) shot.GetPixel(0, y).GetBrightness() < 0.5)
+        End Using
+    End Function
 
     <Fact>
     Public Sub SettingsAreKeptForTheNextRun()

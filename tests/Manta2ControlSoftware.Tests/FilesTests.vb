@@ -178,6 +178,19 @@ Public Class FilesTests
         Dim viewer = Ui.OpenWindow(Of ViewFile)()
         Assert.Equal("A,B|1,2", Table(viewer.ListView1))
         Ui.Run(Sub() viewer.Close())
+        ' An entry whose file is gone is reported.
+        Ui.Run(Sub()
+                   form.ListView1.Items(0).Selected = False
+                   form.ListView1.Items.Add(dir & "/gone.csv").Selected = True
+               End Sub)
+        Ui.Post(Sub() form.Button3.PerformClick())
+        Dim box = Ui.OpenWindow("MessageBoxForm")
+        Assert.Contains("gone.csv", Ui.MessageText(box))
+        Ui.Run(Sub()
+                   box.Close()
+                   form.ListView1.Items.RemoveAt(1)
+                   form.ListView1.Items(0).Selected = True
+               End Sub)
         Press("SSFileForm", "Select to use")
         Assert.Equal(dir & "/x.csv", Main.savedSettings.SnapshotFileLocation)
 
