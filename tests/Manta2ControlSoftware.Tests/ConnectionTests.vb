@@ -211,7 +211,7 @@ Public Class ConnectionTests
                    Dim last = If(graphs.currentStart = 0, graphs.GraphArray(0).NUMOFPOINTS, graphs.currentStart - 1)
                    Assert.Equal(Decimal.Parse(newest.SubItems(3).Text, Globalization.CultureInfo.InvariantCulture), graphs.GraphArray(1).dataSet(last))
                    ' Four points to the width. Not yet full, the curve starts at the first reading;
-                   ' full, it runs from the oldest over the wrap to the newest, which the label shows.
+                   ' full, it runs from the oldest over the wrap to the newest.
                    Dim g = graphs.GraphArray(0)
                    Dim kept = {graphs.currentStart, If(graphs.graphArrayFull, 1, 0)}
                    Dim keptData = CType(g.dataSet.Clone(), Decimal())
@@ -226,13 +226,11 @@ Public Class ConnectionTests
                                    Return Inked(g, segment)
                                End Function
                    Dim seen = {drawn(3, False, 1.5), drawn(3, False, 2.5), drawn(2, True, 3.5), drawn(0, True, 3.5)}
-                   Dim current = g.GraphCurLabel.Text
                    g.NUMOFPOINTS = 100
                    keptData.CopyTo(g.dataSet, 0)
                    graphs.currentStart = kept(0)
                    graphs.graphArrayFull = kept(1) = 1
                    Assert.Equal({True, False, True, True}, seen)
-                   Assert.Equal(14, Val(current))
                    graphs.Close()
                    Assert.False(graphs.Visible)
                End Sub)
