@@ -462,7 +462,7 @@ Partial Public Class Main
                                                         ' A DO sensor takes three grid cells: its parameter
                                                         ' box, then the heat number and the cap number. Each
                                                         ' cell advances the grid by the same toggle.
-                                                        If (commas(0).Contains("DO") And Not commas(0).Contains("CDOM")) Then  'Create text boxes for heat# and cap#
+                                                        If NewMantaSetup.findSensorParam(commas(0)) = "DO" Then  'Create text boxes for heat# and cap#
                                                             NewMantaSetup.LblDOHeatNo.Width = 90
                                                             NewMantaSetup.LblDOHeatNo.Visible = True
                                                             NewMantaSetup.LblDOHeatNo.Text = commas(0) + " Heat No."

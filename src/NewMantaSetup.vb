@@ -238,7 +238,7 @@ Public Class NewMantaSetup
                     row = findFieldRow(conn.Name.Substring(12))
                     xlWorkSheet.Cells(row, "aa") = conn.Text
                     'Like above, this may be a problem using DO as a parameter rather than a serial number
-                    If conn.Name.Substring(12).Contains("DO") And Not conn.Name.Contains("CDOM") Then
+                    If row = FieldNames.DOSN Then
                         xlWorkSheet.Cells(FieldNames.DOHeatNo, "aa") = DOHeatNo.Text
                         xlWorkSheet.Cells(FieldNames.DOCapNo, "aa") = DOCapNo.Text
                     End If
