@@ -410,6 +410,9 @@ Partial Public Class Main
     End Sub
 
     Private Sub initTimeoutHandler(ByVal sender As Object, ByVal e As EventArgs) Handles initTimeoutTimer.Tick
+        ' Skipped while serial numbers are programmed, as in comTimeoutHandler: a scan would put
+        ' "ver" in place of the queued steps, and no reply stops the scan until the restart.
+        If settingSNs Then Exit Sub
         Try
 
             Dim tempKey As Microsoft.Win32.RegistryKey

@@ -156,9 +156,13 @@ Public Class CheckoutSheetTests
         Ui.Post(Sub() sheet.Button12.PerformClick())
         Dim info = Ui.OpenWindow(Of SensorInfo)()
         Ui.Run(Sub() info.OKbutton.PerformClick())
-        Assert.True(Ui.WaitFor(Function() Ui.Forms.Main.commandsToExecute = "" AndAlso fixture.Instrument.IsScrolling, 30))
+        Assert.True(Ui.WaitFor(Function() Ui.Forms.Main.commandsToExecute = "" AndAlso fixture.Instrument.IsScrolling AndAlso sheet.Controls.ContainsKey("TextBoxParamTURB"), 30))
         Dim mark = fixture.Received.ToString().Length
+        Dim scan As Timer = Nothing
         Ui.Run(Sub()
+                   ' A link that has just come back restarts the port scan; its ticks leave the programming alone.
+                   scan = DirectCast(GetType(Main).GetProperty("initTimeoutTimer", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Ui.Forms.Main), Timer)
+                   scan.Start()
                    For Each box In sheet.Controls.Cast(Of Control)().Where(Function(c) c.Name.StartsWith("TextBoxParam"))
                        box.Text = If(box.Name.EndsWith("TURB"), "TB-0999", If(box.Name.EndsWith("HDO"), "HDO-0555", "DP-0777"))
                    Next
@@ -175,6 +179,7 @@ Public Class CheckoutSheetTests
                                      If Ui.Forms.Main.commandsToExecute <> "restart" Then Return False
                                      Ui.Forms.Main.commandsToExecute = ""
                                      Ui.Forms.Main.settingSNs = False
+                                     scan.Stop()
                                      Return True
                                  End Function, 90)
         Dim sent = ""
