@@ -155,9 +155,11 @@ Public Class CheckoutSheetTests
         ' The Sensors & Parameter List step makes a box for each serialized sensor's serial.
         Ui.Post(Sub() sheet.Button12.PerformClick())
         Dim info = Ui.OpenWindow(Of SensorInfo)()
-        Ui.Run(Sub() info.OKbutton.PerformClick())
-        Assert.True(Ui.WaitFor(Function() Ui.Forms.Main.commandsToExecute = "" AndAlso fixture.Instrument.IsScrolling AndAlso sheet.Controls.ContainsKey("TextBoxParamTURB"), 30))
         Dim mark = fixture.Received.ToString().Length
+        Ui.Run(Sub() info.OKbutton.PerformClick())
+        ' Boxes from earlier "si" replies may stand already: the steps after OK must have ended.
+        Assert.True(Ui.WaitFor(Function() Ui.Forms.Main.commandsToExecute = "" AndAlso fixture.Instrument.IsScrolling AndAlso fixture.ReceivedSince(mark).Contains("< scroll -on"), 30))
+        mark = fixture.Received.ToString().Length
         Dim scan As Timer = Nothing
         Ui.Run(Sub()
                    ' A link that has just come back restarts the port scan; its ticks leave the programming alone.

@@ -60,10 +60,18 @@ Public Class LoggingAndSettingsTests
         Assert.True(Ui.WaitFor(Function() M.commandsToExecute = "" AndAlso fx.Instrument.IsScrolling))
     End Sub
 
-    ''' <summary>Waits for a reading, so that the next reply does not meet one.</summary>
+    ''' <summary>Waits for a reading, so that the next reply does not meet one, and restarts the
+    ''' keep-alive timer, so that no keep-alive's reply meets it either.</summary>
     Shared Sub AfterRow()
         Dim n = Ui.Run(Function() M.ListView1.Items.Count)
         Ui.WaitFor(Function() M.ListView1.Items.Count > n, 5)
+        Ui.Run(Sub()
+                   Dim keepAlive = DirectCast(GetType(Main).GetProperty("keepAliveTimer", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Ui.Forms.Main), Timer)
+                   If keepAlive.Enabled Then
+                       keepAlive.Stop()
+                       keepAlive.Start()
+                   End If
+               End Sub)
     End Sub
 
     Sub SetLogging(preset As Func(Of LoggingSetup, RadioButton), file As String, status As String)
