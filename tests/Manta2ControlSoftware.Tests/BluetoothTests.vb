@@ -1,4 +1,3 @@
-Imports System.Reflection
 Imports InTheHand.Net.Bluetooth
 Imports Manta2_Control_Software
 Imports Xunit
@@ -60,7 +59,6 @@ Public Class BluetoothTests
     End Sub
 
     Private Shared Function TimerOn(ByVal name As String) As Boolean
-        Dim timer = GetType(Main).GetProperty(name, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Ui.Forms.Main)
-        Return DirectCast(timer, Timer).Enabled
+        Return Ui.MainTimer(name).Enabled
     End Function
 End Class

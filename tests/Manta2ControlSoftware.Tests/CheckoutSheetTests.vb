@@ -163,7 +163,7 @@ Public Class CheckoutSheetTests
         Dim scan As Timer = Nothing
         Ui.Run(Sub()
                    ' A link that has just come back restarts the port scan; its ticks leave the programming alone.
-                   scan = DirectCast(GetType(Main).GetProperty("initTimeoutTimer", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Ui.Forms.Main), Timer)
+                   scan = Ui.MainTimer("initTimeoutTimer")
                    scan.Start()
                    For Each box In sheet.Controls.Cast(Of Control)().Where(Function(c) c.Name.StartsWith("TextBoxParam"))
                        box.Text = If(box.Name.EndsWith("TURB"), "TB-0999", If(box.Name.EndsWith("HDO"), "HDO-0555", "DP-0777"))

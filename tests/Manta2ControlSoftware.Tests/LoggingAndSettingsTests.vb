@@ -66,7 +66,7 @@ Public Class LoggingAndSettingsTests
         Dim n = Ui.Run(Function() M.ListView1.Items.Count)
         Ui.WaitFor(Function() M.ListView1.Items.Count > n, 5)
         Ui.Run(Sub()
-                   Dim keepAlive = DirectCast(GetType(Main).GetProperty("keepAliveTimer", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Ui.Forms.Main), Timer)
+                   Dim keepAlive = Ui.MainTimer("keepAliveTimer")
                    If keepAlive.Enabled Then
                        keepAlive.Stop()
                        keepAlive.Start()

@@ -122,6 +122,11 @@ Friend Module Ui
         Return found
     End Function
 
+    ''' <summary>One of Main's private timers (a WithEvents property), by name; call on the UI thread.</summary>
+    Public Function MainTimer(ByVal name As String) As Windows.Forms.Timer
+        Return DirectCast(GetType(Global.Manta2_Control_Software.Main).GetProperty(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Forms.Main), Windows.Forms.Timer)
+    End Function
+
     ''' <summary>The text a Mono message box shows.</summary>
     Public Function MessageText(ByVal box As Form) As String
         Return CStr(box.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(box))
