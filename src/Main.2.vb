@@ -138,9 +138,9 @@ Partial Public Class Main
                 ElseIf ReceivedString.LastIndexOf(">") > 4 Then
 
                     ' A reply counts as complete only when a ">" appears past index 4, so a prompt
-                    ' near the start is not taken as the end. Replies containing "od" are dropped
-                    ' without advancing the queue.
-                    If ReceivedString.Contains("od") Then
+                    ' near the start is not taken as the end. Replies containing "od", with no
+                    ' comma-separated record in the step's text, are dropped without advancing the queue.
+                    If ReceivedString.Contains("od") AndAlso Not keepFilesStr.Contains(",") Then
                         keepFilesStr = ""
                         ReceivedString = ""
                         Exit Sub

@@ -297,8 +297,9 @@ Public Class NewMantaSetup
                 MessageBox.Show("File Not Found")
                 Exit Sub
             End If
-            ' A "gf" reply containing "od", case-sensitive, is dropped without a message.
-            If Main.commandsToExecute.StartsWith("gf ") AndAlso filestr.Contains("od") Then
+            ' A "gf" reply containing "od", case-sensitive, with no comma-separated record in it is
+            ' dropped without a message.
+            If Main.commandsToExecute.StartsWith("gf ") AndAlso filestr.Contains("od") AndAlso Not filestr.Contains(",") Then
                 'this is a soft error
                 Exit Sub
             End If

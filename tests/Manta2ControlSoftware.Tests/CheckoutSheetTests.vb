@@ -212,6 +212,9 @@ Public Class CheckoutSheetTests
     <Fact>
     Public Sub SaveLogAndCalFilesFillsTheirSheets()
         OpenSheet()
+        ' A record whose text holds "od" (Iodide) is a record like any other.
+        Dim files = DirectCast(GetType(InstrumentStandIn.Instrument).GetField("files", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(fixture.Instrument), SortedDictionary(Of String, String))
+        files("CAL.LOG") &= "06/02/24,08:15:00,Iodide_mg/L,1.00" & vbCrLf
         Ui.Run(Sub() sheet.Button8.PerformClick())
         Dim box = Ui.OpenWindow("MessageBoxForm")
         Ui.Run(Sub() box.Close())
@@ -220,6 +223,7 @@ Public Class CheckoutSheetTests
         Assert.Equal("Temp_deg_C", wb.GetSheet("Tank Log").GetRow(0).GetCell(2).StringCellValue)
         Assert.Equal("06/03/24", wb.GetSheet("Tank Log").GetRow(1).GetCell(0).StringCellValue)
         Assert.Equal("pH_units", wb.GetSheet("Cal Log").GetRow(1).GetCell(2).StringCellValue)
+        Assert.Equal("Iodide_mg/L", wb.GetSheet("Cal Log").GetRow(wb.GetSheet("Cal Log").LastRowNum).GetCell(2).StringCellValue)
     End Sub
 
     <Fact>
