@@ -16,8 +16,8 @@ Partial Public Class Main
     ''' </summary>
     Private Sub ExecuteAsyncCommands(ByVal responseFromLastCommand As String)
         Dim commandInQueue As String = ""
-        Dim effectiveResponse() As String
-        Dim temp As String = ""
+        Dim firstLineFields() As String
+        Dim firstLine As String = ""
         Try
             ' With an empty queue the reply is ignored and nothing is sent.
             If commandsToExecute.Length > 0 Then
@@ -30,14 +30,14 @@ Partial Public Class Main
                 commandInQueue = commandInQueue.ToLower
 
                 'Look for the reply
-                temp = ""
-                ' Only the first CR-terminated line is split. With no CR yet, temp stays empty and
+                firstLine = ""
+                ' Only the first CR-terminated line is split. With no CR yet, firstLine stays empty and
                 ' the split yields a single empty element. The branches that require two or four
                 ' fields therefore keep their command queued until a complete first line arrives.
                 If responseFromLastCommand.Length > 0 And responseFromLastCommand.IndexOf(Chr(13)) <> -1 Then
-                    temp = responseFromLastCommand.Substring(0, responseFromLastCommand.IndexOf(Chr(13)))
+                    firstLine = responseFromLastCommand.Substring(0, responseFromLastCommand.IndexOf(Chr(13)))
                 End If
-                effectiveResponse = temp.Split(DATADELIMITER)
+                firstLineFields = firstLine.Split(DATADELIMITER)
 
                 ' Removing LF leaves CR as the only line separator for the Split(Chr(13)) calls
                 ' below. Only this local copy is cleaned; branches that read ReceivedString still
@@ -129,7 +129,7 @@ Partial Public Class Main
                             ' the "V", the outer handler catches the exception and "ver" is
                             ' resent.
                             Dim ver = responseFromLastCommand.Substring(responseFromLastCommand.IndexOf("V") + "V".Length, 4)
-                            Dim verS As Object = responseFromLastCommand.Substring(responseFromLastCommand.IndexOf("V") + "V".Length, 5)
+                            Dim verS As String = responseFromLastCommand.Substring(responseFromLastCommand.IndexOf("V") + "V".Length, 5)
                             Try
                                 ' These are the defaults, and the comparisons below only change
                                 ' them. The thresholds form one chain. Above 6.95 enables seconds
@@ -172,8 +172,8 @@ Partial Public Class Main
                             End Try
                             '................ vagary of firmware before version 2.1.7....no real problem.
                             initTimeoutTimer.Stop()
-                            serNumber = responseFromLastCommand
-                            Dim scrollMessageInitialized As Boolean = True
+                            versionReply = responseFromLastCommand
+                            Dim noIntervalItemMatched As Boolean = True
                             ' A version reply containing "V" replaces the whole queue instead of
                             ' removing "ver", so anything queued after it is dropped. This fixes
                             ' the startup order: "si" runs before "p", so tapWaterSetupReady can
@@ -188,13 +188,13 @@ Partial Public Class Main
                             For Each item In ScrollIntervalToolStripMenuItem.DropDown.Items
                                 If item.Text.IndexOf(savedSettings.ScrollInterval.ToString) <> -1 Then
                                     item.Checked = True
-                                    scrollMessageInitialized = False
+                                    noIntervalItemMatched = False
                                 Else
                                     item.Checked = False
                                 End If
                             Next
 
-                            If scrollMessageInitialized Then
+                            If noIntervalItemMatched Then
                                 ScrollIntervalCustom.Checked = True
                                 CustomScroll.Text = savedSettings.ScrollInterval.ToString + " seconds"
                             End If
@@ -218,7 +218,7 @@ Partial Public Class Main
                         ' first CR is skipped and the next line is taken as the header.
                         Dim workstring As String = ReceivedString
                         Dim OneLine As String = ""
-                        Dim temphead() As String
+                        Dim headerFields() As String
                         Dim index As Integer = 0
 
                         InitMainListViews()
@@ -233,28 +233,28 @@ Partial Public Class Main
                                 ' Lines with fewer than three comma fields are passed over.
                                 ' Skipping stops when a line with at least three fields appears or
                                 ' when five or fewer characters remain.
-                                temphead = OneLine.Split(",")
+                                headerFields = OneLine.Split(",")
                                 'Filter out lines when the manta doesn't respond correctly - minor bug in firmware
-                                While temphead.Length < 3 And workstring.Length > 5
+                                While headerFields.Length < 3 And workstring.Length > 5
                                     OneLine = workstring.Substring(0, workstring.IndexOf(Chr(13)))
                                     workstring = workstring.Substring(workstring.IndexOf(Chr(13)) + 1)
-                                    temphead = OneLine.Split(",")
+                                    headerFields = OneLine.Split(",")
                                 End While
-                                If temphead.Length > 2 Then
+                                If headerFields.Length > 2 Then
                                     headerLine = ""
-                                    For index = 0 To temphead.Length - 1
+                                    For index = 0 To headerFields.Length - 1
                                         Dim ch1 As New ColumnHeader
                                         Dim ch2 As New ColumnHeader
                                         'realize we are getting the gui information early.
-                                        temphead(index) = temphead(index).Trim()
-                                        ch1.Text = temphead(index)
+                                        headerFields(index) = headerFields(index).Trim()
+                                        ch1.Text = headerFields(index)
                                         ch1.Text = ch1.Text.Replace("_", " ")
-                                        ch2.Text = temphead(index)
+                                        ch2.Text = headerFields(index)
                                         ch2.Text = ch1.Text.Replace("_", " ")
-                                        ' tempCIdx ends up as the last header column whose text
+                                        ' temperatureColumnIndex ends up as the last header column whose text
                                         ' contains "emp".
                                         If ch1.Text.Contains("emp") Then
-                                            tempCIdx = index
+                                            temperatureColumnIndex = index
                                         End If
 
                                         headerLine = headerLine + ch1.Text + ","
@@ -279,10 +279,10 @@ Partial Public Class Main
                                 End If
                             End If
                         End If
-                        ' temphead is assigned only when the text held a CR. Without one it is
+                        ' headerFields is assigned only when the text held a CR. Without one it is
                         ' Nothing here, the NullReferenceException is caught below and "hdr" stays
                         ' queued. A header with fewer than three fields also keeps "hdr" queued.
-                        If temphead.Length > 2 Then
+                        If headerFields.Length > 2 Then
                             If commandsToExecute.IndexOf("|") <> -1 Then
                                 commandsToExecute = commandsToExecute.Substring(commandsToExecute.IndexOf("|") + 1)
                             Else
@@ -328,20 +328,20 @@ Partial Public Class Main
                                 If responseFromLastCommand.StartsWith("*") Then
                                     UpdateToolStripProgressBar()
                                 Else
-                                    If (effectiveResponse.Length = 2) Then
+                                    If (firstLineFields.Length = 2) Then
                                         Dim files() As String
                                         files = responseFromLastCommand.Split(Convert.ToChar(13))
-                                        Dim tdx As Integer = 0
+                                        Dim lineIndex As Integer = 0
                                         ' Every line before the first one containing "*" is a file
                                         ' entry, and CAL.LOG entries are left out of both lists.
                                         ' With no "*" line the index runs past the array; the
                                         ' exception is caught and "dir" stays queued.
-                                        Do While files(tdx).IndexOf("*") = -1
-                                            If files(tdx).IndexOf("CAL.LOG") = -1 Then
-                                                FileForm.AddToFileList(files(tdx))
-                                                NewMantaLog.AddToExistingFileList(files(tdx))
+                                        Do While files(lineIndex).IndexOf("*") = -1
+                                            If files(lineIndex).IndexOf("CAL.LOG") = -1 Then
+                                                FileForm.AddToFileList(files(lineIndex))
+                                                NewMantaLog.AddToExistingFileList(files(lineIndex))
                                             End If
-                                            tdx = tdx + 1
+                                            lineIndex = lineIndex + 1
                                         Loop
                                         FileForm.ReselectFiles()
                                         FileForm.RedrawGraphs()
@@ -374,38 +374,38 @@ Partial Public Class Main
                             Else
                                 commandsToExecute = ""
                             End If
-                        ElseIf (effectiveResponse(0).IndexOf("Sensor Info:") <> -1) And (responseFromLastCommand.IndexOf(">") <> -1) Then
+                        ElseIf (firstLineFields(0).IndexOf("Sensor Info:") <> -1) And (responseFromLastCommand.IndexOf(">") <> -1) Then
                             'only work w/ the serial string if it contains something; hopefully that avoids an ambiguous end/data issue.
                             sensors = responseFromLastCommand.Split(Chr(13))
                             If responseFromLastCommand.IndexOf("DPTH") <> -1 Then
                                 hasDepthSensor = True
                             End If
-                            Dim tempint As Integer = 1
-                            Dim tempint2 As Integer = 0
+                            Dim gridRow As Integer = 1
+                            Dim gridSide As Integer = 0
 
                             DebugScrollMenuItem.DropDownItems.Clear()
 
                             NewMantaSetup.TextBox12.Text = "N/A"
                             NewMantaSetup.TextBox17.Text = "N/A"
 
-                            tempint = 2 ' To skip the depth (if there is a depth - if there is no depth, it will end up getting skipped anyway)
+                            gridRow = 2 ' To skip the depth (if there is a depth - if there is no depth, it will end up getting skipped anyway)
                             For Each sensor As String In sensors
                                 ' Lines containing "ensor", ">", "PH" or "COND" create no entries.
                                 If Not (sensor.IndexOf("ensor") <> -1 Or sensor.IndexOf(">") <> -1 Or sensor.IndexOf("PH") <> -1 Or sensor.IndexOf("COND") <> -1) Then
 
-                                    Dim commas As String() = sensor.Split(",")
-                                    If commas.Length >= 6 Then
+                                    Dim sensorFields As String() = sensor.Split(",")
+                                    If sensorFields.Length >= 6 Then
                                         ' An ORP sensor fills the fixed fields on the setup screen
                                         ' instead of getting a menu item or a parameter box.
                                         If sensor.Contains("ORP") Then
-                                            NewMantaSetup.TextBox12.Text = commas(1)
-                                            NewMantaSetup.TextBox12.Tag = commas(5)
-                                            NewMantaSetup.subBatch = commas(1)
+                                            NewMantaSetup.TextBox12.Text = sensorFields(1)
+                                            NewMantaSetup.TextBox12.Tag = sensorFields(5)
+                                            NewMantaSetup.subBatch = sensorFields(1)
                                         Else
                                             'This works - you can hover over and set parameters.
                                             DropDownItem1 = New ToolStripMenuItem
-                                            DropDownItem1.Name = commas(0) + "_" + commas(1) + "_ToolStripMenuItem"
-                                            DropDownItem1.Text = commas(0) + " " + commas(5)
+                                            DropDownItem1.Name = sensorFields(0) + "_" + sensorFields(1) + "_ToolStripMenuItem"
+                                            DropDownItem1.Text = sensorFields(0) + " " + sensorFields(5)
                                             AddHandler DropDownItem1.Click, AddressOf DebugScrollMenuItem_Click
                                             DebugScrollMenuItem.DropDownItems.Add(DropDownItem1)
                                             ' params holds the lines of the latest "p" reply. In
@@ -416,108 +416,108 @@ Partial Public Class Main
                                             If params.Length > 1 Then
                                                 tapWaterSetupReady = True
                                                 For Each parameter As String In params
-                                                    If commas(0).Contains(NewMantaSetup.findSensorParam(parameter)) Then
+                                                    If sensorFields(0).Contains(NewMantaSetup.findSensorParam(parameter)) Then
                                                         'do the comparison.
 
                                                         TextBoxLabelToAdd = New Label 'create new Label for TextBox
-                                                        TextBoxLabelToAdd.Name = "TBLbl" + commas(0)
+                                                        TextBoxLabelToAdd.Name = "TBLbl" + sensorFields(0)
                                                         TextBoxLabelToAdd.Width = 90
 
-                                                        TextBoxLabelToAdd.Text = commas(0)
-                                                        ' Cells fill a two-column grid. tempint is the row
-                                                        ' and tempint2 the side (0 left, 1 right), with rows
+                                                        TextBoxLabelToAdd.Text = sensorFields(0)
+                                                        ' Cells fill a two-column grid. gridRow is the row
+                                                        ' and gridSide the side (0 left, 1 right), with rows
                                                         ' 26 pixels apart below Button12. Labels go in col2
                                                         ' or col3 and boxes in col1 or col4. Starting at row
                                                         ' 2 with Button12.Top = 100, the first row is at y =
                                                         ' 152.
-                                                        If tempint2 = 0 Then
-                                                            TextBoxLabelToAdd.Location = New Point(NewMantaSetup.col2, NewMantaSetup.Button12.Top + (26 * tempint))
+                                                        If gridSide = 0 Then
+                                                            TextBoxLabelToAdd.Location = New Point(NewMantaSetup.col2, NewMantaSetup.Button12.Top + (26 * gridRow))
                                                         Else
-                                                            TextBoxLabelToAdd.Location = New Point(NewMantaSetup.col3, NewMantaSetup.Button12.Top + (26 * tempint))
+                                                            TextBoxLabelToAdd.Location = New Point(NewMantaSetup.col3, NewMantaSetup.Button12.Top + (26 * gridRow))
                                                         End If
                                                         NewMantaSetup.Controls.Add(TextBoxLabelToAdd) 'add new Label to List
 
                                                         TextBoxToAdd = New TextBox 'create new TextBox
                                                         TextBoxToAdd.ReadOnly = False
-                                                        TextBoxToAdd.Name = "TextBoxParam" + commas(0)
+                                                        TextBoxToAdd.Name = "TextBoxParam" + sensorFields(0)
                                                         TextBoxToAdd.Text = NewMantaSetup.fieldValues(NewMantaSetup.findFieldRow(parameter)) 'apply the equivalent label name to the new Label
-                                                        TextBoxToAdd.Tag = commas(5)
+                                                        TextBoxToAdd.Tag = sensorFields(5)
                                                         TextBoxToAdd.Visible = True
-                                                        If tempint2 = 0 Then 'determines whether on left or right side
-                                                            TextBoxToAdd.Location = New Point(NewMantaSetup.col1, NewMantaSetup.Button12.Top + (26 * tempint)) 'position beneath Button10
-                                                        Else 'tempint2=1
-                                                            TextBoxToAdd.Location = New Point(NewMantaSetup.col4, NewMantaSetup.Button12.Top + (26 * tempint)) 'position beneath Button10
+                                                        If gridSide = 0 Then 'determines whether on left or right side
+                                                            TextBoxToAdd.Location = New Point(NewMantaSetup.col1, NewMantaSetup.Button12.Top + (26 * gridRow)) 'position beneath Button10
+                                                        Else 'gridSide=1
+                                                            TextBoxToAdd.Location = New Point(NewMantaSetup.col4, NewMantaSetup.Button12.Top + (26 * gridRow)) 'position beneath Button10
                                                             'position to right of first column
                                                         End If
                                                         NewMantaSetup.Controls.Add(TextBoxToAdd) 'add new TextBox to List
 
 
-                                                        If (tempint2 = 0) Then
-                                                            tempint2 = 1 'toggle between right and left column
+                                                        If (gridSide = 0) Then
+                                                            gridSide = 1 'toggle between right and left column
                                                         Else
-                                                            tempint = tempint + 1
-                                                            tempint2 = 0
+                                                            gridRow = gridRow + 1
+                                                            gridSide = 0
                                                         End If
 
                                                         ' A DO sensor takes three grid cells: its parameter
                                                         ' box, then the heat number and the cap number. Each
                                                         ' cell advances the grid by the same toggle.
-                                                        If NewMantaSetup.findSensorParam(commas(0)) = "DO" Then  'Create text boxes for heat# and cap#
+                                                        If NewMantaSetup.findSensorParam(sensorFields(0)) = "DO" Then  'Create text boxes for heat# and cap#
                                                             NewMantaSetup.LblDOHeatNo.Width = 90
                                                             NewMantaSetup.LblDOHeatNo.Visible = True
-                                                            NewMantaSetup.LblDOHeatNo.Text = commas(0) + " Heat No."
+                                                            NewMantaSetup.LblDOHeatNo.Text = sensorFields(0) + " Heat No."
 
-                                                            If (tempint2 = 0) Then 'new row
-                                                                NewMantaSetup.LblDOHeatNo.Location = New Point(NewMantaSetup.col2, NewMantaSetup.Button12.Top + (26 * tempint)) 'position beneath Button10
-                                                            Else 'tempint2=1
-                                                                NewMantaSetup.LblDOHeatNo.Location = New Point(NewMantaSetup.col3, NewMantaSetup.Button12.Top + (26 * tempint)) 'position beneath Button10
+                                                            If (gridSide = 0) Then 'new row
+                                                                NewMantaSetup.LblDOHeatNo.Location = New Point(NewMantaSetup.col2, NewMantaSetup.Button12.Top + (26 * gridRow)) 'position beneath Button10
+                                                            Else 'gridSide=1
+                                                                NewMantaSetup.LblDOHeatNo.Location = New Point(NewMantaSetup.col3, NewMantaSetup.Button12.Top + (26 * gridRow)) 'position beneath Button10
                                                             End If
 
 
-                                                            NewMantaSetup.DOHeatNo.Text = NewMantaSetup.fieldValues(12) 'apply the equivalent label name to the new Label
-                                                            NewMantaSetup.DOHeatNo.Tag = commas(5)
+                                                            NewMantaSetup.DOHeatNo.Text = NewMantaSetup.fieldValues(NewMantaSetup.FieldNames.DOHeatNo) 'apply the equivalent label name to the new Label
+                                                            NewMantaSetup.DOHeatNo.Tag = sensorFields(5)
                                                             NewMantaSetup.DOHeatNo.Visible = True
-                                                            If (tempint2 = 0) Then
-                                                                NewMantaSetup.DOHeatNo.Location = New Point(NewMantaSetup.col1, NewMantaSetup.Button12.Top + (26 * tempint)) 'position beneath Button10
+                                                            If (gridSide = 0) Then
+                                                                NewMantaSetup.DOHeatNo.Location = New Point(NewMantaSetup.col1, NewMantaSetup.Button12.Top + (26 * gridRow)) 'position beneath Button10
                                                             Else
-                                                                NewMantaSetup.DOHeatNo.Location = New Point(NewMantaSetup.col4, NewMantaSetup.Button12.Top + (26 * tempint)) 'position beneath Button10
+                                                                NewMantaSetup.DOHeatNo.Location = New Point(NewMantaSetup.col4, NewMantaSetup.Button12.Top + (26 * gridRow)) 'position beneath Button10
                                                             End If
 
                                                             'toggle between right and left column
-                                                            If (tempint2 = 0) Then
-                                                                tempint2 = 1
+                                                            If (gridSide = 0) Then
+                                                                gridSide = 1
                                                             Else
-                                                                tempint = tempint + 1
-                                                                tempint2 = 0
+                                                                gridRow = gridRow + 1
+                                                                gridSide = 0
                                                             End If
 
 
                                                             NewMantaSetup.LblDOCapNo.Width = 90
                                                             NewMantaSetup.LblDOCapNo.Visible = True
-                                                            NewMantaSetup.LblDOCapNo.Text = commas(0) + " Cap No."
+                                                            NewMantaSetup.LblDOCapNo.Text = sensorFields(0) + " Cap No."
 
-                                                            If (tempint2 = 0) Then 'new row
-                                                                NewMantaSetup.LblDOCapNo.Location = New Point(NewMantaSetup.col2, NewMantaSetup.Button12.Top + (26 * tempint)) 'position beneath Button10
+                                                            If (gridSide = 0) Then 'new row
+                                                                NewMantaSetup.LblDOCapNo.Location = New Point(NewMantaSetup.col2, NewMantaSetup.Button12.Top + (26 * gridRow)) 'position beneath Button10
                                                             Else
-                                                                NewMantaSetup.LblDOCapNo.Location = New Point(NewMantaSetup.col3, NewMantaSetup.Button12.Top + (26 * tempint)) 'position beneath Button10
+                                                                NewMantaSetup.LblDOCapNo.Location = New Point(NewMantaSetup.col3, NewMantaSetup.Button12.Top + (26 * gridRow)) 'position beneath Button10
                                                             End If
 
 
-                                                            NewMantaSetup.DOCapNo.Text = NewMantaSetup.fieldValues(13) 'apply the equivalent label name to the new Label
-                                                            NewMantaSetup.DOCapNo.Tag = commas(5)
+                                                            NewMantaSetup.DOCapNo.Text = NewMantaSetup.fieldValues(NewMantaSetup.FieldNames.DOCapNo) 'apply the equivalent label name to the new Label
+                                                            NewMantaSetup.DOCapNo.Tag = sensorFields(5)
                                                             NewMantaSetup.DOCapNo.Visible = True
-                                                            If (tempint2 = 0) Then 'new row
-                                                                NewMantaSetup.DOCapNo.Location = New Point(NewMantaSetup.col1, NewMantaSetup.Button12.Top + (26 * tempint)) 'position beneath Button10
+                                                            If (gridSide = 0) Then 'new row
+                                                                NewMantaSetup.DOCapNo.Location = New Point(NewMantaSetup.col1, NewMantaSetup.Button12.Top + (26 * gridRow)) 'position beneath Button10
                                                             Else
-                                                                NewMantaSetup.DOCapNo.Location = New Point(NewMantaSetup.col4, NewMantaSetup.Button12.Top + (26 * tempint)) 'position beneath Button10
+                                                                NewMantaSetup.DOCapNo.Location = New Point(NewMantaSetup.col4, NewMantaSetup.Button12.Top + (26 * gridRow)) 'position beneath Button10
                                                             End If
 
                                                             'toggle between right and left column
-                                                            If (tempint2 = 0) Then
-                                                                tempint2 = 1
+                                                            If (gridSide = 0) Then
+                                                                gridSide = 1
                                                             Else
-                                                                tempint = tempint + 1
-                                                                tempint2 = 0
+                                                                gridRow = gridRow + 1
+                                                                gridSide = 0
                                                             End If
                                                         End If
                                                         ' Only the first parameter matching a sensor gets a
@@ -533,15 +533,15 @@ Partial Public Class Main
 
                             ' A half-filled last row counts as used. Label6, Label11 and Label12
                             ' then sit 20 pixels below the next row; with Button12.Top = 100 and
-                            ' tempint = 4 that is y = 224.
-                            If (tempint2 = 1) Then 'new row
-                                tempint = tempint + 1
+                            ' gridRow = 4 that is y = 224.
+                            If (gridSide = 1) Then 'new row
+                                gridRow = gridRow + 1
                             End If
-                            NewMantaSetup.Label6.Location = New Point(NewMantaSetup.col1, NewMantaSetup.Button12.Top + 20 + (26 * tempint)) 'position beneath Button10
-                            NewMantaSetup.Label11.Location = New Point(NewMantaSetup.col3, NewMantaSetup.Button12.Top + 20 + (26 * tempint)) 'position beneath Button10
-                            NewMantaSetup.Label12.Location = New Point(NewMantaSetup.col4, NewMantaSetup.Button12.Top + 20 + (26 * tempint)) 'position beneath Button10
+                            NewMantaSetup.Label6.Location = New Point(NewMantaSetup.col1, NewMantaSetup.Button12.Top + 20 + (26 * gridRow)) 'position beneath Button10
+                            NewMantaSetup.Label11.Location = New Point(NewMantaSetup.col3, NewMantaSetup.Button12.Top + 20 + (26 * gridRow)) 'position beneath Button10
+                            NewMantaSetup.Label12.Location = New Point(NewMantaSetup.col4, NewMantaSetup.Button12.Top + 20 + (26 * gridRow)) 'position beneath Button10
 
-                            tempint = tempint + 1
+                            gridRow = gridRow + 1
 
                             UpdateToolStripProgressBar()
 
@@ -909,20 +909,20 @@ Partial Public Class Main
                 ElseIf commandInQueue = "p -l" Then
                     Try
                         ' The first line must split into exactly four fields, otherwise "p -l"
-                        ' stays queued. The params declared below is local and shadows the field
-                        ' that "si" reads, so this reply leaves that field unchanged.
-                        If effectiveResponse.Length = 4 Then
+                        ' stays queued. The lines are read into the local paramLines, so this reply
+                        ' leaves the params field that "si" reads unchanged.
+                        If firstLineFields.Length = 4 Then
                             InitCalibrateMenu()
                             SensorInfo.InitParamTable()
 
-                            Dim params() As String = responseFromLastCommand.Split(Convert.ToChar(13))
+                            Dim paramLines() As String = responseFromLastCommand.Split(Convert.ToChar(13))
                             Dim index As Integer = 0
 
-                            Do While params(index).IndexOf(">") = -1
-                                params(index) = params(index).Replace("_", " ")
-                                SensorInfo.AddToParamSensorTable(params(index))
+                            Do While paramLines(index).IndexOf(">") = -1
+                                paramLines(index) = paramLines(index).Replace("_", " ")
+                                SensorInfo.AddToParamSensorTable(paramLines(index))
 
-                                AddToCalibrateMenu(params(index))
+                                AddToCalibrateMenu(paramLines(index))
                                 index = index + 1
                             Loop
                             ' This strips leading and trailing commas from the accumulated table.
@@ -930,7 +930,7 @@ Partial Public Class Main
 
                             UpdateToolStripProgressBar()
 
-                            Do While params(index).IndexOf(">") = -1
+                            Do While paramLines(index).IndexOf(">") = -1
                                 index = index + 1
                             Loop
                             If commandsToExecute.IndexOf("|") <> -1 Then
@@ -948,22 +948,19 @@ Partial Public Class Main
                     Try
                         ' The first line must split into exactly two fields, otherwise "log" stays
                         ' queued.
-                        If effectiveResponse.Length = 2 Then
+                        If firstLineFields.Length = 2 Then
                             UpdateToolStripProgressBar()
 
                             Dim statusWords() As String
-                            statusWords = responseFromLastCommand.Split(Convert.ToChar(","))
+                            statusWords = responseFromLastCommand.Split(","c)
 
                             ' The file name is the text between the first pair of double quotes in
                             ' the second comma field. The interval and its unit are the fifth and
                             ' sixth space-separated words of that same field.
-                            Dim filename() As String = statusWords(1).Split(Chr(&H22))
-                            Dim remainderOfResponse() As String = statusWords(1).Split(" ")
+                            Dim quotedParts() As String = statusWords(1).Split(Chr(&H22))
+                            Dim secondFieldWords() As String = statusWords(1).Split(" ")
 
-                            Dim adc As Integer = 0
-                            Dim pop As Integer = 0
-
-                            logFileName = filename(1)
+                            logFileName = quotedParts(1)
                             NewMantaSetup.TextBox4.Text = logFileName
                             If statusWords(0).IndexOf("on") <> -1 Then
                                 loggingIsOn = True
@@ -980,9 +977,9 @@ Partial Public Class Main
                                     Logging.Text = "Scuba Logging is OFF"
                                 End If
                             End If
-                            loggingInterval = remainderOfResponse(4)
+                            loggingInterval = secondFieldWords(4)
 
-                            If remainderOfResponse(5) = "sec" Then
+                            If secondFieldWords(5) = "sec" Then
                                 LoggingSetup.LogIntervalIsSeconds = True
                             Else
                                 LoggingSetup.LogIntervalIsSeconds = False
@@ -999,7 +996,7 @@ Partial Public Class Main
                                 ' Minutes are shown as hours plus the remainder: 120 gives "2 hr 0
                                 ' min", and 45 gives "45 min".
                                 If logIntervalInteger >= 60 Then
-                                    ToolStripStatusLabel4.Text += Convert.ToUInt16(logIntervalInteger \ 60).ToString + " hr "
+                                    ToolStripStatusLabel4.Text += (logIntervalInteger \ 60).ToString + " hr "
                                 End If
                                 ToolStripStatusLabel4.Text += (logIntervalInteger Mod 60).ToString + " min"
                             End If
@@ -1024,7 +1021,7 @@ Partial Public Class Main
                         ToolStripProgressBar1.Value = ToolStripProgressBar1.Maximum
                         ' This blocks the calling thread for half a second with the progress bar
                         ' full, before the repaint.
-                        System.Threading.Thread.Sleep(500)
+                        Thread.Sleep(500)
                         Me.Invalidate()
 
                     End If

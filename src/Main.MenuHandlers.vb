@@ -54,7 +54,7 @@ Partial Public Class Main
     Public ProdVer As String = "0.0.0.0"
     Dim DebugMode As Boolean = False
     Dim portOpenCount As Integer = 0
-    Dim serNumber As String = ""
+    Dim versionReply As String = ""
     Public timeToDisplay As String = ""
     Dim DropDownItem1 As ToolStripMenuItem
     Dim TextBoxToAdd As TextBox
@@ -132,13 +132,9 @@ Partial Public Class Main
                 End If
                 logFile = logFile.Trim()
 
-                ' checking for the header start
-                Dim it As Object = logFile.Length
                 ' A name holding a line feed has its first character dropped. Without one, the
                 ' name is used as it is.
-                If logFile.IndexOf(Chr(10)) = -1 Then
-                    it = logFile.Length  ' assume length
-                Else ' this is a 'normal' logged file
+                If logFile.IndexOf(Chr(10)) <> -1 Then
                     logFile = logFile.Substring(1)
                 End If
 
@@ -214,34 +210,34 @@ Partial Public Class Main
 
         End Try
     End Sub
-    Public Sub HandleError(ByVal sender As String, ByVal exc As Exception, ByVal errorType As Integer)
-        Dim writeError As StreamWriter
+    Public Sub HandleError(ByVal source As String, ByVal exc As Exception, ByVal errorType As Integer)
+        Dim errorLogWriter As StreamWriter
         Try
             myListener.IndentLevel += 1
             ' A message of exactly "No Error" traces plain received text as "Read:" rather than as
             ' an error.
             If exc.Message = "No Error" Then
-                myListener.WriteLine("Read: " & sender & vbCrLf)
+                myListener.WriteLine("Read: " & source & vbCrLf)
             Else
-                myListener.WriteLine(sender & " Error: " & exc.Message & vbCrLf & exc.StackTrace)
+                myListener.WriteLine(source & " Error: " & exc.Message & vbCrLf & exc.StackTrace)
             End If
             myListener.IndentLevel -= 1
 
             If DebugMode Then
                 ' Create a writer and open the file:
-                writeError = File.AppendText(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments), "errorLog.txt"))
+                errorLogWriter = File.AppendText(Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.CommonDocuments), "errorLog.txt"))
                 Try
                     If exc.Message = "No Error" Then
-                        writeError.WriteLine("Read: " & sender & vbCrLf)
+                        errorLogWriter.WriteLine("Read: " & source & vbCrLf)
                     Else
-                        writeError.WriteLine(sender & " Error: " & exc.Message & vbCrLf & exc.StackTrace)
+                        errorLogWriter.WriteLine(source & " Error: " & exc.Message & vbCrLf & exc.StackTrace)
                     End If
 
                     ' Close the stream:
-                    writeError.Close()
+                    errorLogWriter.Close()
                 Finally
-                    If Not writeError Is Nothing Then
-                        TryCast(writeError, IDisposable).Dispose()
+                    If Not errorLogWriter Is Nothing Then
+                        errorLogWriter.Dispose()
                     End If
                 End Try
             End If
@@ -249,7 +245,7 @@ Partial Public Class Main
             ' box. LOGASEVENT (2) adds an event entry. LOGASEXC (4) logs the exception instead of
             ' the entry. LOGASQUIT (8) also closes the form.
             If errorType >= Me.SHOWMSG Then
-                MsgBox(sender & " Error: " & exc.Message & vbCrLf & exc.StackTrace)
+                MsgBox(source & " Error: " & exc.Message & vbCrLf & exc.StackTrace)
                 If errorType >= Me.LOGASEXC Then
                     My.Application.Log.WriteException(exc)
                 ElseIf errorType >= Me.LOGASEVENT Then
@@ -408,18 +404,18 @@ Partial Public Class Main
         If TestMantaConnected(True) Then
             Try
                 If ProceedWithLoggingChange() Then
-                    Dim test As DialogResult = DateTimeSet.ShowDialog()
-                    If test = Windows.Forms.DialogResult.OK Or test = Windows.Forms.DialogResult.Yes Then
+                    Dim answer As DialogResult = DateTimeSet.ShowDialog()
+                    If answer = Windows.Forms.DialogResult.OK Or answer = Windows.Forms.DialogResult.Yes Then
                         ' The dialog fields are sent as typed, e.g. "time 14 5 0|date 2024 3
                         ' 9|wconfig". Yes means the values came from the PC clock.
-                        commandsToExecute = "time " & DateTimeSet.Hour.Text.ToString() & " " & _
-                                            DateTimeSet.Minute.Text.ToString & " " & _
-                                            DateTimeSet.Second.Text.ToString() & _
-                                            "|date " & DateTimeSet.Year.Text.ToString() & " " & DateTimeSet.Month.Text.ToString & " " & _
-                                            DateTimeSet.Day.Text.ToString() & _
+                        commandsToExecute = "time " & DateTimeSet.Hour.Text & " " & _
+                                            DateTimeSet.Minute.Text & " " & _
+                                            DateTimeSet.Second.Text & _
+                                            "|date " & DateTimeSet.Year.Text & " " & DateTimeSet.Month.Text & " " & _
+                                            DateTimeSet.Day.Text & _
                                             "|wconfig"
                         SendSerialData(commandsToExecute.Substring(0, commandsToExecute.IndexOf("|")))
-                        If test = Windows.Forms.DialogResult.Yes Then
+                        If answer = Windows.Forms.DialogResult.Yes Then
                             CustomMessageBox.autoClose = True
                             CustomMessageBox.Line1 = "Scuba was synched to PC"
                             CustomMessageBox.Line2 = ""
@@ -434,12 +430,12 @@ Partial Public Class Main
     End Sub
 
     Private Sub ScrollInterval_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ScrollInterval1.Click, ScrollInterval2.Click, ScrollInterval5.Click, ScrollInterval10.Click, ScrollInterval15.Click, ScrollInterval30.Click, ScrollInterval60.Click
-        Dim newInterval As System.Windows.Forms.ToolStripMenuItem = DirectCast(sender, System.Windows.Forms.ToolStripMenuItem)
+        Dim clickedItem As ToolStripMenuItem = DirectCast(sender, ToolStripMenuItem)
         Try
             ' The menu text must be a number followed by a space, e.g. "10 seconds" gives 10. Text
             ' without a space, or outside 0–65535, throws and leaves the checks and scrolling
             ' unchanged.
-            savedSettings.ScrollInterval = Convert.ToUInt16(newInterval.Text.Substring(0, newInterval.Text.IndexOf(" ")))
+            savedSettings.ScrollInterval = Convert.ToUInt16(clickedItem.Text.Substring(0, clickedItem.Text.IndexOf(" ")))
 
             ' uncheck all
             For Each itm As ToolStripMenuItem In ScrollIntervalToolStripMenuItem.DropDown.Items
@@ -447,7 +443,7 @@ Partial Public Class Main
             Next
 
             ' check this one
-            newInterval.Checked = True
+            clickedItem.Checked = True
         Catch
             Exit Sub
         End Try
@@ -571,7 +567,7 @@ Partial Public Class Main
         customParamFormShowing = True
         If CustomParameter.ShowDialog() = Windows.Forms.DialogResult.OK Then
             commandsToExecute = "customparam " & CustomParameter.paramName & " " & CustomParameter.paramEquation & "|scroll -on"
-            SendSerialData(commandsToExecute.Substring(0, commandsToExecute.IndexOf(("|"))))
+            SendSerialData(commandsToExecute.Substring(0, commandsToExecute.IndexOf("|")))
 
         Else
             ' On cancel, only scrolling is resumed.
@@ -585,7 +581,7 @@ Partial Public Class Main
         customParamFormShowing = True
         If DelCustomParameter.ShowDialog() = Windows.Forms.DialogResult.OK Then
             commandsToExecute = "delcustomparam " & DelCustomParameter.paramName & "|scroll -on"
-            SendSerialData(commandsToExecute.Substring(0, commandsToExecute.IndexOf(("|"))))
+            SendSerialData(commandsToExecute.Substring(0, commandsToExecute.IndexOf("|")))
 
         Else
             commandsToExecute = "scroll -on"
@@ -652,11 +648,11 @@ Partial Public Class Main
     End Sub
 
     Private Sub ListView1_ColumnWidthChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.ColumnWidthChangedEventArgs) Handles ListView1.ColumnWidthChanged
-        Dim ct As Integer = 0
+        Dim columnIndex As Integer = 0
         For Each column As ColumnHeader In ListView1.Columns
             ' ListView2 must have at least as many columns as ListView1, or this indexing throws.
-            ListView2.Columns.Item(ct).Width = column.Width
-            ct += 1
+            ListView2.Columns.Item(columnIndex).Width = column.Width
+            columnIndex += 1
         Next
     End Sub
 

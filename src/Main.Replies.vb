@@ -18,8 +18,8 @@ Partial Public Class Main
     Private ReceivedString As String
     Dim headerLine As String
     Dim indexOfNewline As Integer
-    Dim toAdd As String
-    Dim tempCIdx As Integer
+    Dim lastDataRow As String
+    Dim temperatureColumnIndex As Integer
     Public keepFilesStr As String
 
     ''' <summary>
@@ -301,7 +301,7 @@ Partial Public Class Main
                                     debugStep += 1
                                     keepAliveTimer.Start()
 
-                                ElseIf Not ReceivedString.IndexOf(Convert.ToChar(">")) = -1 Then
+                                ElseIf Not ReceivedString.IndexOf(">"c) = -1 Then
 
                                     ExecuteAsyncCommands(ReceivedString)
                                     ReceivedString = ""
@@ -333,7 +333,7 @@ Partial Public Class Main
                                                 ' Opens in append mode, so earlier snapshots are
                                                 ' kept.
                                                 myWriter = New StreamWriter(FileName, True)
-                                            Catch ewx As Exception
+                                            Catch ex As Exception
                                                 CustomMessageBox.Line1 = "Access denied. Close the snapshot file if open."
                                                 CustomMessageBox.Line2 = "Click OK to try again, or Cancel."
                                                 CustomMessageBox.HelpText = "The file may be in use by another program.  Or your logon may not be authorized to write to this file."
@@ -353,16 +353,16 @@ Partial Public Class Main
                                             ' "d,t,v1,v2". Without one, the buffer is written as
                                             ' received, less CR and LF.
                                             If Not ReceivedString.IndexOf("#DATA: ") = -1 Then
-                                                Dim dataDelimted() As String
-                                                dataDelimted = StringToWrite.Split(DATADELIMITER)
-                                                mantaDate = dataDelimted(0).Substring(7)
-                                                mantaTime = dataDelimted(1)
+                                                Dim dataFields() As String
+                                                dataFields = StringToWrite.Split(DATADELIMITER)
+                                                mantaDate = dataFields(0).Substring(7)
+                                                mantaTime = dataFields(1)
                                                 showDC = True
                                                 If circStatusIsPresent Then
-                                                    StringToWrite = dataDelimted(0).Substring(7) & "," & dataDelimted(1)
+                                                    StringToWrite = dataFields(0).Substring(7) & "," & dataFields(1)
                                                     Dim i As Int16
-                                                    For i = 3 To dataDelimted.Length - 1
-                                                        StringToWrite &= "," & dataDelimted(i)
+                                                    For i = 3 To dataFields.Length - 1
+                                                        StringToWrite &= "," & dataFields(i)
                                                     Next
                                                     ReceivedString = StringToWrite
                                                 End If
@@ -428,7 +428,7 @@ Partial Public Class Main
                                     ExecuteAsyncCommands(ReceivedString)
                                     ReceivedString = ""
 
-                                ElseIf Not ReceivedString.IndexOf(Convert.ToChar("?")) = -1 And ReceivedString.IndexOf("#TEXT") = -1 Then
+                                ElseIf Not ReceivedString.IndexOf("?"c) = -1 And ReceivedString.IndexOf("#TEXT") = -1 Then
                                     ' The reply is treated as rejected, and the head of the queue
                                     ' is sent again rather than removed.
                                     HandleError("Throwing away " + ReceivedString, New System.Exception("No Error"), TRACEONLY)
@@ -457,7 +457,7 @@ Partial Public Class Main
                         CommandPrompt.ListBox2.Items.Insert(0, Now.ToLongTimeString & ":  " & StringToWrite)
 
                     Else
-                        If Not ReceivedString.IndexOf(Convert.ToChar("?")) = -1 And ReceivedString.IndexOf("#TEXT") = -1 Then
+                        If Not ReceivedString.IndexOf("?"c) = -1 And ReceivedString.IndexOf("#TEXT") = -1 Then
                             HandleError("Throwing away " + ReceivedString, New System.Exception("No Error"), TRACEONLY)
                             If Not commandsToExecute.IndexOf("|") = -1 Then
                                 SendSerialData(commandsToExecute.Substring(0, commandsToExecute.IndexOf("|")))
@@ -500,16 +500,16 @@ Partial Public Class Main
                             ' present, otherwise field 2. In "#DATA: 0.05,0.08,23.11,-2.71" with
                             ' no status column that is 23.11.
                             If Not StringToWrite.IndexOf("#DATA") = -1 Then  '#DATA: 0.05,0.08,23.11,-2.71
-                                Dim dataDelimted() As String
-                                dataDelimted = StringToWrite.Split(DATADELIMITER)
+                                Dim dataFields() As String
+                                dataFields = StringToWrite.Split(DATADELIMITER)
                                 Try
                                     If circStatusIsPresent Then
                                         Try
-                                            CalibrateSubForm.AddValueToGraph(Convert.ToSingle(dataDelimted(3)))
+                                            CalibrateSubForm.AddValueToGraph(Convert.ToSingle(dataFields(3)))
                                         Catch
 
                                             Try
-                                                CalibrateSubForm.AddValueToGraph(Convert.ToSingle(dataDelimted(3).Replace(".", ",")))
+                                                CalibrateSubForm.AddValueToGraph(Convert.ToSingle(dataFields(3).Replace(".", ",")))
                                                 commaForDecimal = True
 
                                             Catch ex As Exception
@@ -521,10 +521,10 @@ Partial Public Class Main
                                         End Try
                                     Else
                                         Try
-                                            CalibrateSubForm.AddValueToGraph(Convert.ToSingle(dataDelimted(2)))
+                                            CalibrateSubForm.AddValueToGraph(Convert.ToSingle(dataFields(2)))
                                         Catch
                                             Try
-                                                CalibrateSubForm.AddValueToGraph(Convert.ToSingle(dataDelimted(2).Replace(".", ",")))
+                                                CalibrateSubForm.AddValueToGraph(Convert.ToSingle(dataFields(2).Replace(".", ",")))
                                                 commaForDecimal = True
 
                                             Catch ex As Exception
@@ -586,40 +586,39 @@ Partial Public Class Main
                                 StringToWrite = StringToWrite.Replace("#DATA", "")
                                 StringToWrite = StringToWrite.Replace(">", "")
                                 StringToWrite = StringToWrite.Trim
-                                Dim dataDelimted() As String
-                                dataDelimted = StringToWrite.Split(DATADELIMITER)
-                                mantaDate = dataDelimted(0)
-                                mantaTime = dataDelimted(1)
+                                Dim dataFields() As String
+                                dataFields = StringToWrite.Split(DATADELIMITER)
+                                mantaDate = dataFields(0)
+                                mantaTime = dataFields(1)
 
 
                                 If circStatusIsPresent Then
                                     ' A status field starting with "0" means off; any other value
                                     ' means on. The field is then removed from the row, as in the
                                     ' snapshot path.
-                                    If dataDelimted(2).StartsWith("0") Then
+                                    If dataFields(2).StartsWith("0") Then
                                         TurnCirculatorOn.Text = "Circulator is OFF"
                                         circulatorIsOn = False
                                     Else
                                         TurnCirculatorOn.Text = "Circulator is ON"
                                         circulatorIsOn = True
                                     End If
-                                    StringToWrite = dataDelimted(0) & "," & dataDelimted(1)
+                                    StringToWrite = dataFields(0) & "," & dataFields(1)
                                     Dim i As Int16
-                                    For i = 3 To dataDelimted.Length - 1
-                                        If tempCIdx = i - 1 Then
-                                            dataDelimted(i) = dataDelimted(i) & "5"
+                                    For i = 3 To dataFields.Length - 1
+                                        If temperatureColumnIndex = i - 1 Then
+                                            dataFields(i) = dataFields(i) & "5"
                                         End If
-                                        StringToWrite &= "," & dataDelimted(i)
+                                        StringToWrite &= "," & dataFields(i)
 
                                     Next
                                 End If
                                 AddToMainListViewItem(StringToWrite)
                                 ' Keeps the most recent displayed row.
-                                toAdd = StringToWrite
+                                lastDataRow = StringToWrite
 
                                 If Graphs.IsGraphInitialized Then
                                     gotGraphData = True
-                                    Dim i2 As Decimal
                                     Dim i3 As Integer
                                     ' Skips the date and time fields, so "d,t,1.2,3.4" becomes
                                     ' "1.2,3.4" before graphing.

@@ -19,9 +19,7 @@ Partial Public Class Main
 
 
     Private Sub SetBPToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles SetBPToolStripMenuItem.Click
-        Dim NotUsed As Boolean
-        NotUsed = TestMantaConnected(True)
-        If NotUsed = True Then
+        If TestMantaConnected(True) = True Then
             Try
                 ' The flag is cleared on both the success and the error path.
                 bpFormShowing = True
@@ -70,9 +68,7 @@ Partial Public Class Main
     End Sub
 
     Private Sub TakeaSnapshot_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles TakeaSnapshot.Click, TakeaSnapshotWithAnnotate.Click
-        Dim notUsed As Boolean
-        notUsed = TestMantaConnected(True)
-        If notUsed = True Then
+        If TestMantaConnected(True) = True Then
             Try
                 Dim aButton As Windows.Forms.Button
                 aButton = DirectCast(sender, Windows.Forms.Button)
@@ -130,9 +126,7 @@ Partial Public Class Main
             ' CurrentDeployment throws when the program was not installed through ClickOnce, and
             ' the Catch then uses a fixed version. Main_Paint splits ProdVer on dots and reads two
             ' parts, so it must contain at least one dot.
-            Dim tmpversion As Version = DeployedVersion()
-            Dim sInfo As String = String.Format("{0}", tmpversion)
-            ProdVer = sInfo
+            ProdVer = String.Format("{0}", DeployedVersion())
         Catch
             'cannot get current version
             ProdVer = "2.2.9"
@@ -300,7 +294,7 @@ Partial Public Class Main
     Function comsOpen() As Boolean
         ' usingBT is used as a count, so any nonzero value counts as open. Or evaluates both
         ' sides, so mantaPort must exist even in Bluetooth mode.
-        Return CInt(mantaPort.IsOpen Or usingBT)
+        Return mantaPort.IsOpen Or usingBT
     End Function
 
     Private Sub halfsecondTimerHandler(ByVal sender As Object, ByVal e As EventArgs) Handles halfsecondTimer.Tick
@@ -308,10 +302,8 @@ Partial Public Class Main
         ' no pipe, so it also hides the message box, clears the queue and sets restartNextTime.
         If settingSNs Then
             If commandsToExecute.IndexOf("|") <> -1 Then
-                Dim tempstring As String
                 ' The +1 keeps the trailing pipe in the displayed text.
-                tempstring = commandsToExecute.Substring(0, commandsToExecute.IndexOf("|") + 1)
-                CustomMessageBox.Line1 = "Programming Scuba, " & tempstring
+                CustomMessageBox.Line1 = "Programming Scuba, " & commandsToExecute.Substring(0, commandsToExecute.IndexOf("|") + 1)
                 If CustomMessageBox.Visible = False Then
                     CustomMessageBox.Show()
                 End If
@@ -327,7 +319,7 @@ Partial Public Class Main
             End If
         Else
             halfsecondTimer.Stop()
-            AddToMainListViewItem(toAdd)
+            AddToMainListViewItem(lastDataRow)
         End If
     End Sub
 
@@ -415,44 +407,44 @@ Partial Public Class Main
         If settingSNs Then Exit Sub
         Try
 
-            Dim tempKey As Microsoft.Win32.RegistryKey
-            Dim SerialKey As String
+            Dim serialCommKey As RegistryKey
+            Dim portList As String
 
 
             ' Each value under SERIALCOMM maps a device name to a port name such as COM3.
             ' OpenSubKey returns Nothing when the key is absent, and reading its values then
             ' throws into the outer Catch.
-            tempKey = Registry.LocalMachine.OpenSubKey("HARDWARE" & "\DEVICEMAP\SERIALCOMM\", False)
+            serialCommKey = Registry.LocalMachine.OpenSubKey("HARDWARE" & "\DEVICEMAP\SERIALCOMM\", False)
 
             ' Reset the entry string:
-            SerialKey = ""
+            portList = ""
             ' Clear the array containing the previous entries
             Array.Clear(PortsString, 0, PortsString.Length)
 
 
             ' The following variable will contain data about a key
-            Dim tempKeyData As String
+            Dim valueName As String
 
             ' Iterate through the COM-port entries in the
             ' DEVICEMAP/SERIALCOMM key which lists the available Serial
             ' ports
-            For Each tempKeyData In tempKey.GetValueNames
+            For Each valueName In serialCommKey.GetValueNames
 
                 ' Only entries whose name contains "Serial" are used
-                If tempKeyData.IndexOf("Serial") <> -1 Then
+                If valueName.IndexOf("Serial") <> -1 Then
                     ' Add the Key to the array
                     ' with data
-                    SerialKey += tempKey.GetValue(tempKeyData) + ","
+                    portList += serialCommKey.GetValue(valueName) + ","
                 End If
-            Next tempKeyData
-            tempKey.Close()
+            Next valueName
+            serialCommKey.Close()
 
             ' If at least one serial port was detected, update
-            ' SerialKey and delete any leading/trailing commas.
-            If SerialKey.Length > 0 Then
+            ' portList and delete any leading/trailing commas.
+            If portList.Length > 0 Then
                 ' For example, "COM3,COM5," becomes {"COM3", "COM5"}.
-                SerialKey = SerialKey.Trim(",")
-                PortsString = Strings.Split(SerialKey, ",")
+                portList = portList.Trim(",")
+                PortsString = Strings.Split(portList, ",")
 
                 If DebugCOM Then
                     MessageBox.Show("Trying ports")
@@ -521,7 +513,7 @@ Partial Public Class Main
                 If currentPort.IndexOf("COM") <> -1 Then
                     Try
                         'Attempt to do this 1 time
-                        Dim SerialPortExists As Object = False
+                        Dim SerialPortExists As Boolean = False
                         Dim s As String
 
                         For Each s In PortsString
@@ -640,11 +632,7 @@ Partial Public Class Main
                         If (data.IndexOf("snapshot") <> -1) Then
                             Exit Do
                         End If
-                        If (data.IndexOf("scroll") <> -1) Then
-                            leftovers = ""
-                        Else
-                            leftovers = ""
-                        End If
+                        leftovers = ""
 
 
                         myListener.WriteLine("About to write.")
@@ -740,39 +728,37 @@ Partial Public Class Main
                 ' Polling makes this handler wait until updateTextBox has run. Nothing is invoked
                 ' once FormClosingBool is set.
                 result = ListView1.BeginInvoke(New myDelegate(AddressOf updateTextBox))
-                Dim myString As String
 
                 While result.IsCompleted = False
                     Thread.Sleep(10)
                 End While
 
-                myString = CStr(ListView1.EndInvoke(result))
+                ListView1.EndInvoke(result)
 
             End If
-        Catch ex As System.Threading.ThreadAbortException
-            ex = Nothing
+        Catch ex As ThreadAbortException
         Catch ex As Exception
             Me.HandleError(Me.Name, ex, LOGASEVENT)
         End Try
     End Sub
 
-    Sub BluetoothConnected(ByVal useBT As Boolean, ByVal useName As String)
+    Sub BluetoothConnected(ByVal connected As Boolean, ByVal deviceName As String)
         CustomMessageBox.ShowedError = False
         enableCTTimer = True
-        btName = useName
+        btName = deviceName
 
-        If useBT Then
+        If connected Then
             ' usingBT counts connections. It is decremented only while positive, so it never goes
             ' below zero.
             usingBT += 1
         Else
             If usingBT > 0 Then
-                Dim ab As ListViewItem
-                For Each ab In ListView1.Items
-                    ' btName was just set to useName, so rows named after the device being
+                Dim item As ListViewItem
+                For Each item In ListView1.Items
+                    ' btName was just set to deviceName, so rows named after the device being
                     ' disconnected are removed.
-                    If ab.Text = btName Then
-                        ab.Remove()
+                    If item.Text = btName Then
+                        item.Remove()
                     End If
                 Next
                 usingBT -= 1
@@ -782,7 +768,7 @@ Partial Public Class Main
 
         ' On connect, "ver" is both sent and queued. On disconnect, all three timers stop, so no
         ' scan or keep-alive runs.
-        If useBT Then
+        If connected Then
             DiscoveryForm.btwrite("ver" + vbCrLf)
             commandsToExecute = "ver"
             ToolStripProgressBar1.Visible = True
