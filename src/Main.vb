@@ -137,7 +137,7 @@ Partial Public Class Main
             Dim i As Integer
 
             ' Only indexes 1 to 34 are cleared; index 0 is left as it is.
-            For i = 1 To 34
+            For i = 1 To NewMantaSetup.FieldNames.Cust
                 NewMantaSetup.fieldValues(i) = ""
             Next
 

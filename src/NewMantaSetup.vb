@@ -2,7 +2,7 @@ Public Class NewMantaSetup
     ''' <summary>
     ''' Indexed by FieldNames, so the upper bound must be at least the largest enum value.
     ''' </summary>
-    Public fieldValues(34) As String
+    Public fieldValues(FieldNames.Cust) As String
     Dim xlApp As New Microsoft.Office.Interop.Excel.Application
     'the Setup
     Dim xlWorkBook As Microsoft.Office.Interop.Excel.Workbook
@@ -12,8 +12,8 @@ Public Class NewMantaSetup
     Dim xlWorkSheet2 As Microsoft.Office.Interop.Excel.Worksheet
     Dim row As Integer = 1
     Dim col As Integer = 1
-    Dim row2 As Integer = 1
-    Dim col5 As Integer = 1
+    Dim masterRow As Integer = 1
+    Dim masterCol As Integer = 1
 
     Public SetupFileName As String
     Public SetupFileDir As String
@@ -26,8 +26,8 @@ Public Class NewMantaSetup
 
     ''' <summary>
     ''' Each value is the row in column AA of the Setup sheet where that field is stored, so UNDEF
-    ''' keeps rows starting at 1. Cust is 34, which matches the bound of fieldValues and the 1 To 34
-    ''' read at load; inserting a member shifts every later row in existing workbooks.
+    ''' keeps rows starting at 1. Cust, 34, is the bound of fieldValues and the last row read at
+    ''' load; inserting a member shifts every later row in existing workbooks.
     ''' </summary>
     Enum FieldNames
         UNDEF
@@ -76,9 +76,9 @@ Public Class NewMantaSetup
         Me.Close()
     End Sub
     Private Sub addtoExcel2(ByVal val1 As Object)
-        ' The caller sets row2 and resets col5 to 1 before the first write of a row.
-        xlWorkSheet2.Cells(row2, col5) = val1
-        col5 = col5 + 1
+        ' The caller sets masterRow and resets masterCol to 1 before the first write of a row.
+        xlWorkSheet2.Cells(masterRow, masterCol) = val1
+        masterCol = masterCol + 1
     End Sub
     Public Function findSensorParam(ByVal val1 As String) As String
         'maps a control name to its parameter code
@@ -103,8 +103,7 @@ Public Class NewMantaSetup
         If (val1.Contains("Vente")) Then Return ("VDPH")
         If (val1.Contains("TDG")) Then Return ("TDG")
         If (val1.Contains("PAR")) Then Return ("PAR")
-        ' No match returns the string "100".
-        Return (100)
+        Return "100"
     End Function
     ''' <summary>
     ''' The first match wins, so specific names are tested before general ones, as with Chl_red
@@ -158,12 +157,8 @@ Public Class NewMantaSetup
         row = row + 1
     End Sub
 
-    ''' <summary>
-    ''' Despite its name, this handles Button3, the save button; Button1 is handled by
-    ''' Button1_Click_1.
-    ''' </summary>
-    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
-        Dim prevSensor As String = ""
+    Private Sub Button3_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button3.Click
+        Dim prevParamPos As String = ""
         'clear out the row column (top left of spread sheet)
         Me.row = 1
         col = 1
@@ -204,39 +199,39 @@ Public Class NewMantaSetup
         ' Each setting is followed by wconfig. The string starts with the same sn command that is
         ' sent directly at the end of this sub.
         Dim cmndStr As String = "sn " & TextBox2.Text & "|wconfig|" & "bp " & TextBox3.Text & "|wconfig|" & "log -f " & TextBox4.Text & "|wconfig"
-        Dim conn As Control
-        Dim sensorSN As String
-        Dim sensorBdSerNum As String
+        Dim ctl As Control
+        Dim paramPos As String
+        Dim sensorPos As String
 
         'This iterates over all the controls on the form and looks for the text boxes created to capture SNs
-        For Each conn In Me.Controls
-            If conn.Name.Contains("TextBoxParam") Then
+        For Each ctl In Me.Controls
+            If ctl.Name.Contains("TextBoxParam") Then
                 'Try to pull the tag apart, the left of the ":" signifies the parameter position and the right of 
                 'the colon signifies the sensor position
-                If conn.Tag Is Nothing Then
-                    sensorSN = "0"
-                    sensorBdSerNum = "0"
-                ElseIf conn.Tag.ToString.Length > 0 Then
+                If ctl.Tag Is Nothing Then
+                    paramPos = "0"
+                    sensorPos = "0"
+                ElseIf ctl.Tag.ToString.Length > 0 Then
                     ' Example: Tag "3:2" gives pt 3 and se 2. A Tag with no colon gives se "0",
                     ' and an empty Tag skips the control entirely.
-                    If conn.Tag.ToString.Contains(":") Then
+                    If ctl.Tag.ToString.Contains(":") Then
                         'This is a bit tricky, but if the tag on this widget has ":", then this is a sensor serial number
                         'And the TAG carries the parameter and sensor position, else it is just the parameter position
-                        sensorSN = conn.Tag.ToString.Substring(0, conn.Tag.ToString.IndexOf(":"))
-                        sensorBdSerNum = conn.Tag.ToString.Substring(conn.Tag.ToString.IndexOf(":") + 1)
+                        paramPos = ctl.Tag.ToString.Substring(0, ctl.Tag.ToString.IndexOf(":"))
+                        sensorPos = ctl.Tag.ToString.Substring(ctl.Tag.ToString.IndexOf(":") + 1)
                     Else
-                        sensorSN = conn.Tag
-                        sensorBdSerNum = "0"
+                        paramPos = ctl.Tag
+                        sensorPos = "0"
                     End If
                 Else
                     Continue For
                 End If
-                If conn.Name.Length > 12 Then
+                If ctl.Name.Length > 12 Then
                     ' Example: "TextBoxParamTURB" gives "TURB" from index 12, the length of
                     ' "TextBoxParam", which maps to TurbSN, row 15. Names that match nothing return
                     ' 100, a row outside the 1 to 34 read back at load.
-                    row = findFieldRow(conn.Name.Substring(12))
-                    xlWorkSheet.Cells(row, "aa") = conn.Text
+                    row = findFieldRow(ctl.Name.Substring(12))
+                    xlWorkSheet.Cells(row, "aa") = ctl.Text
                     'Like above, this may be a problem using DO as a parameter rather than a serial number
                     If row = FieldNames.DOSN Then
                         xlWorkSheet.Cells(FieldNames.DOHeatNo, "aa") = DOHeatNo.Text
@@ -245,18 +240,18 @@ Public Class NewMantaSetup
                 Else
                 End If
                 'appends the cmndstr if this sensor is not temp or depth, and its tag has non-null data
-                If Not conn.Name.Contains("DPTH") And Not conn.Name.Contains("Tmp") And Not conn.Tag Is Nothing Then
-                    'If sensorBdSerNum is duplicative to previous, don't add the pt
-                    If prevSensor = sensorSN Then
-                        cmndStr = cmndStr & "|se " & sensorBdSerNum & "|sn " & conn.Text & "|cf w"
-                    ElseIf prevSensor = "" Then
+                If Not ctl.Name.Contains("DPTH") And Not ctl.Name.Contains("Tmp") And Not ctl.Tag Is Nothing Then
+                    'If paramPos is duplicative to previous, don't add the pt
+                    If prevParamPos = paramPos Then
+                        cmndStr = cmndStr & "|se " & sensorPos & "|sn " & ctl.Text & "|cf w"
+                    ElseIf prevParamPos = "" Then
                         'first case
-                        cmndStr = cmndStr & "|pt " & sensorSN & "|se " & sensorBdSerNum & "|sn " & conn.Text & "|cf w"
+                        cmndStr = cmndStr & "|pt " & paramPos & "|se " & sensorPos & "|sn " & ctl.Text & "|cf w"
                     Else
                         'its a new pt so close the last one
-                        cmndStr = cmndStr & "|exit|pt " & sensorSN & "|se " & sensorBdSerNum & "|sn " & conn.Text & "|cf w"
+                        cmndStr = cmndStr & "|exit|pt " & paramPos & "|se " & sensorPos & "|sn " & ctl.Text & "|cf w"
                     End If
-                    prevSensor = sensorSN
+                    prevParamPos = paramPos
                 End If
             End If
 
@@ -268,7 +263,7 @@ Public Class NewMantaSetup
         Dim gPix As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(pic)
         ' Copies whatever is on screen in the form's area, so any window covering the form ends up
         ' in the image.
-        gPix.CopyFromScreen(New Point(Me.Left, Me.Top), System.Drawing.Point.Empty, pic.Size)
+        gPix.CopyFromScreen(New Point(Me.Left, Me.Top), Point.Empty, pic.Size)
         ' The image file is named from TextBox3's text, so this name changes with that box.
         pic.Save(SetupFileDir & TextBox3.Text & "_ss.png", System.Drawing.Imaging.ImageFormat.Png)
         ' The picture is placed at 50,50 at two thirds of the form size; a 547 × 776 form gives
@@ -369,26 +364,26 @@ Public Class NewMantaSetup
         End Try
 
     End Sub
-    Private Sub SetupButton(ByRef c As System.Windows.Forms.Button, ByVal d As Integer)
-        c.Left = d
+    Private Sub SetupButton(ByRef button As System.Windows.Forms.Button, ByVal left As Integer)
+        button.Left = left
         ' Buttons span two columns, 200 pixels.
-        c.Width = colwidth * 2
+        button.Width = colwidth * 2
     End Sub
     ''' <summary>
     ''' A TextBox-first pair goes on the left half, with the box at col1 and the label at col2. A
     ''' Label-first pair goes on the right, with the label at col3 and the box at col4.
     ''' </summary>
-    Private Sub SetupRLColumnPair(ByVal a As System.Windows.Forms.TextBox, ByRef b As System.Windows.Forms.Label)
-        a.Left = col1
-        a.TextAlign = HorizontalAlignment.Center
-        b.Left = col2
-        b.TextAlign = ContentAlignment.MiddleLeft
+    Private Sub SetupRLColumnPair(ByVal box As System.Windows.Forms.TextBox, ByRef label As System.Windows.Forms.Label)
+        box.Left = col1
+        box.TextAlign = HorizontalAlignment.Center
+        label.Left = col2
+        label.TextAlign = ContentAlignment.MiddleLeft
     End Sub
-    Private Sub SetupRLColumnPair(ByVal a As System.Windows.Forms.Label, ByRef b As System.Windows.Forms.TextBox)
-        a.Left = col3
-        a.TextAlign = ContentAlignment.MiddleRight
-        b.Left = col4
-        b.TextAlign = HorizontalAlignment.Center
+    Private Sub SetupRLColumnPair(ByVal label As System.Windows.Forms.Label, ByRef box As System.Windows.Forms.TextBox)
+        label.Left = col3
+        label.TextAlign = ContentAlignment.MiddleRight
+        box.Left = col4
+        box.TextAlign = HorizontalAlignment.Center
     End Sub
     'These are the "columns" for the text and the data ib the right/left pairs
     Public colwidth As Integer = 100
@@ -454,9 +449,8 @@ Public Class NewMantaSetup
                 MessageBox.Show("Excel is not properly installed!!")
                 Exit Sub
             End If
-            Dim filePlusDir = SetupFileDir & SetupFileName
             ' A unit with no workbook yet leaves initedFile False and the serial box editable.
-            If Not My.Computer.FileSystem.FileExists(filePlusDir) Then Exit Sub
+            If Not My.Computer.FileSystem.FileExists(SetupFileDir & SetupFileName) Then Exit Sub
 
             Try
                 xlApp = New Microsoft.Office.Interop.Excel.Application
@@ -468,12 +462,12 @@ Public Class NewMantaSetup
             End Try
             initedFile = True
             TextBox2.ReadOnly = True
-            Dim val As Object
+            Dim cell As Object
             ' The loop variable shadows the row field. Empty cells give Nothing, which leaves the
             ' matching text box empty.
-            For row As Integer = 1 To 34
-                val = xlWorkSheet.Cells(row, "aa")
-                fieldValues(row) = val.value
+            For row As Integer = 1 To FieldNames.Cust
+                cell = xlWorkSheet.Cells(row, "aa")
+                fieldValues(row) = cell.value
             Next
 
 
@@ -536,12 +530,12 @@ Public Class NewMantaSetup
             SetupFileName = TextBox2.Text.Substring(4) & ".xls"
             MasterFileName = "MasterList.xls"
             Main.logFileName = TextBox4.Text
-            Dim conn As Control
-            For Each conn In Me.Controls
-                If conn.Name.Contains("TextBoxTapWaterBdSer") Then
+            Dim ctl As Control
+            For Each ctl In Me.Controls
+                If ctl.Name.Contains("TextBoxTapWaterBdSer") Then
                     ' Depth boxes keep their own serial; every other board-serial box is set to
                     ' the unit serial.
-                    If Not conn.Name.Contains("TextBoxTapWaterBdSerDepth") Then conn.Text = TextBox2.Text
+                    If Not ctl.Name.Contains("TextBoxTapWaterBdSerDepth") Then ctl.Text = TextBox2.Text
                 End If
 
             Next
@@ -549,34 +543,34 @@ Public Class NewMantaSetup
 
     End Sub
 
-    Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
         'enlarges the controls on the form proportionally
-        Dim conn As Control
-        For Each conn In Me.Controls
+        Dim ctl As Control
+        For Each ctl In Me.Controls
 
             ' Each click multiplies sizes and positions by 1.09 and truncates them to integers.
             ' The font is reset to regular Microsoft Sans Serif, so bold or other styles are lost.
-            conn.Font = New Font("Microsoft Sans Serif", conn.Font.Size * 1.09, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
-            conn.Width = conn.Width * 1.09
-            conn.Height = conn.Height * 1.09
-            conn.Top = conn.Top * 1.09
-            conn.Left = conn.Left * 1.09
+            ctl.Font = New Font("Microsoft Sans Serif", ctl.Font.Size * 1.09, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+            ctl.Width = ctl.Width * 1.09
+            ctl.Height = ctl.Height * 1.09
+            ctl.Top = ctl.Top * 1.09
+            ctl.Left = ctl.Left * 1.09
 
         Next
 
     End Sub
 
     Private Sub Button4_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button4.Click
-        Dim conn As Control
-        For Each conn In Me.Controls
+        Dim ctl As Control
+        For Each ctl In Me.Controls
 
             ' 0.9 is not the inverse of 1.09: one click of each leaves controls about 2% smaller
             ' (1.09 × 0.9 = 0.981).
-            conn.Font = New Font("Microsoft Sans Serif", conn.Font.Size * 0.9, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
-            conn.Width = conn.Width * 0.9
-            conn.Height = conn.Height * 0.9
-            conn.Top = conn.Top * 0.9
-            conn.Left = conn.Left * 0.9
+            ctl.Font = New Font("Microsoft Sans Serif", ctl.Font.Size * 0.9, FontStyle.Regular, GraphicsUnit.Point, CType(0, Byte))
+            ctl.Width = ctl.Width * 0.9
+            ctl.Height = ctl.Height * 0.9
+            ctl.Top = ctl.Top * 0.9
+            ctl.Left = ctl.Left * 0.9
 
         Next
 
@@ -588,10 +582,10 @@ Public Class NewMantaSetup
         Main.commandsToExecute = ""
         ' With no command pending, the comment box goes to the Comments sheet.
         AppendLogFiles(TextBox13.Text)
-        Dim temp As String, smon As String, spar1 As String
+        Dim depthSN As String, turbSN As String, doSN As String
 
         Try
-            Dim result As Object = Reflection.Missing.Value
+            Dim misValue As Object = Reflection.Missing.Value
             'write out a screenshot of the window and save the new file
             xlApp = New Microsoft.Office.Interop.Excel.Application
             xlWorkBook = xlApp.Workbooks.Open(SetupFileDir & SetupFileName)
@@ -604,21 +598,21 @@ Public Class NewMantaSetup
 
             Dim pic As System.Drawing.Bitmap = New System.Drawing.Bitmap(Me.Width, Me.Height)
             Dim gPix As System.Drawing.Graphics = System.Drawing.Graphics.FromImage(pic)
-            gPix.CopyFromScreen(New Point(Me.Left, Me.Top), System.Drawing.Point.Empty, pic.Size)
+            gPix.CopyFromScreen(New Point(Me.Left, Me.Top), Point.Empty, pic.Size)
             pic.Save(SetupFileDir & TextBox3.Text & "_ss.png", System.Drawing.Imaging.ImageFormat.Png)
             xlWorkSheet.Shapes.AddPicture(SetupFileDir & TextBox3.Text & "_ss.png", Microsoft.Office.Core.MsoTriState.msoFalse, Microsoft.Office.Core.MsoTriState.msoCTrue, 50, 50, Me.Width * 2 / 3, Me.Height * 2 / 3)
             gPix.Dispose()
             pic.Dispose()
 
-            xlWorkBook.Close(True, result, result)
+            xlWorkBook.Close(True, misValue, misValue)
 
             'open the master list and find the next empty row
-            col5 = 1
+            masterCol = 1
             xlWorkBook2 = xlApp.Workbooks.Open(SetupFileDir & MasterFileName)
             xlWorkSheet2 = xlWorkBook2.Sheets("sheet1")
             ' Looks upward from A10000 for the last filled cell: if A57 is the last one, the new
             ' row is 58. Anything below A10000 is not considered.
-            row2 = xlWorkSheet2.Range("A10000").End(Microsoft.Office.Interop.Excel.XlDirection.xlUp).Row + 1
+            masterRow = xlWorkSheet2.Range("A10000").End(Microsoft.Office.Interop.Excel.XlDirection.xlUp).Row + 1
 
             addtoExcel2(TextBox2.Text) 'SN
             addtoExcel2(TextBox1.Text) 'SO
@@ -628,42 +622,41 @@ Public Class NewMantaSetup
 
 
             'NOTE these are in the same order as in the old master file
-            Dim io As Integer = 0
-            temp = ""
-            smon = "" : spar1 = "" : Dim tmp2 As String = ""
-            Dim tmp3 As String = "" : Dim tmp4 As String = "" : Dim tmp5 As String = ""
-            Dim tmp6 As String = ""
+            depthSN = ""
+            turbSN = "" : doSN = "" : Dim otherSN1 As String = ""
+            Dim otherSN2 As String = "" : Dim otherSN3 As String = "" : Dim otherSN4 As String = ""
+            Dim otherSN5 As String = ""
             ' Each other parameter box fills only the first empty slot, in Me.Controls order, and
             ' a box with empty text leaves its slot open for the next one. The summary row spans
             ' 13 columns, A to M: five unit fields followed by eight parameters.
-            For Each conn As Control In Me.Controls
-                If conn.Name.Contains("TextBoxParamDPTH") Then
-                    temp = conn.Text ' DEPTH
-                ElseIf conn.Name.Contains("TextBoxParamTURB") Then
-                    smon = conn.Text ' TURBIDITY
-                ElseIf conn.Name.Contains("TextBoxParamHDO") Or conn.Name.Contains("TextBoxParamODO") Then
-                    spar1 = conn.Text ' DISSOLVED OXYGEN
-                ElseIf conn.Name.Contains("TextBoxParam") And tmp2 = "" Then
-                    tmp2 = conn.Text
-                ElseIf conn.Name.Contains("TextBoxParam") And tmp3 = "" Then
-                    tmp3 = conn.Text
-                ElseIf conn.Name.Contains("TextBoxParam") And tmp4 = "" Then
-                    tmp4 = conn.Text
-                ElseIf conn.Name.Contains("TextBoxParam") And tmp5 = "" Then
-                    tmp5 = conn.Text
-                ElseIf conn.Name.Contains("TextBoxParam") And tmp6 = "" Then
-                    tmp6 = conn.Text
+            For Each ctl As Control In Me.Controls
+                If ctl.Name.Contains("TextBoxParamDPTH") Then
+                    depthSN = ctl.Text ' DEPTH
+                ElseIf ctl.Name.Contains("TextBoxParamTURB") Then
+                    turbSN = ctl.Text ' TURBIDITY
+                ElseIf ctl.Name.Contains("TextBoxParamHDO") Or ctl.Name.Contains("TextBoxParamODO") Then
+                    doSN = ctl.Text ' DISSOLVED OXYGEN
+                ElseIf ctl.Name.Contains("TextBoxParam") And otherSN1 = "" Then
+                    otherSN1 = ctl.Text
+                ElseIf ctl.Name.Contains("TextBoxParam") And otherSN2 = "" Then
+                    otherSN2 = ctl.Text
+                ElseIf ctl.Name.Contains("TextBoxParam") And otherSN3 = "" Then
+                    otherSN3 = ctl.Text
+                ElseIf ctl.Name.Contains("TextBoxParam") And otherSN4 = "" Then
+                    otherSN4 = ctl.Text
+                ElseIf ctl.Name.Contains("TextBoxParam") And otherSN5 = "" Then
+                    otherSN5 = ctl.Text
                 End If
             Next
-            addtoExcel2(temp) 'DPTH
-            addtoExcel2(smon) 'TURB
-            addtoExcel2(spar1) 'DO
-            addtoExcel2(tmp2)
-            addtoExcel2(tmp3)
-            addtoExcel2(tmp4)
-            addtoExcel2(tmp5)
-            addtoExcel2(tmp6)
-            xlWorkBook2.Close(True, result, result)
+            addtoExcel2(depthSN) 'DPTH
+            addtoExcel2(turbSN) 'TURB
+            addtoExcel2(doSN) 'DO
+            addtoExcel2(otherSN1)
+            addtoExcel2(otherSN2)
+            addtoExcel2(otherSN3)
+            addtoExcel2(otherSN4)
+            addtoExcel2(otherSN5)
+            xlWorkBook2.Close(True, misValue, misValue)
             xlApp.Quit()
 
         Catch ex As Exception

@@ -26,15 +26,15 @@ Namespace Microsoft.Office.Interop.Excel
             For Each wb In Workbooks.OpenBooks.ToArray()
                 wb.Close(False)
             Next
-            Workbooks.Quitted = True
+            Workbooks.HasQuit = True
         End Sub
     End Class
 
     Public Class Workbooks
         Friend ReadOnly OpenBooks As New List(Of Workbook)
-        Friend Quitted As Boolean
+        Friend HasQuit As Boolean
         Public Function Open(ByVal path As String) As Workbook
-            If Quitted Then Throw New System.Runtime.InteropServices.COMException("The application has quit.")
+            If HasQuit Then Throw New System.Runtime.InteropServices.COMException("The application has quit.")
             Dim wb As New Workbook(Me, path)
             OpenBooks.Add(wb)
             Return wb
@@ -246,12 +246,12 @@ Namespace Microsoft.Office.Interop.Excel
         ' Embeds the PNG at left/top with width/height (points); pictures already on the sheet stay.
         Public Sub AddPicture(ByVal fileName As String, ByVal linkToFile As Microsoft.Office.Core.MsoTriState, ByVal saveWithDocument As Microsoft.Office.Core.MsoTriState, ByVal left As Single, ByVal top As Single, ByVal width As Single, ByVal height As Single)
             Dim sheet As ISheet = ws.Sheet
-            Dim pic As Integer = ws.Parent.Book.AddPicture(File.ReadAllBytes(fileName), PictureType.PNG)
+            Dim pictureIndex As Integer = ws.Parent.Book.AddPicture(File.ReadAllBytes(fileName), PictureType.PNG)
             Dim c1, dx1, c2, dx2, r1, dy1, r2, dy2 As Integer
             Locate(left, True, c1, dx1) : Locate(left + width, True, c2, dx2)
             Locate(top, False, r1, dy1) : Locate(top + height, False, r2, dy2)
             Dim patriarch As IDrawing = If(sheet.DrawingPatriarch, sheet.CreateDrawingPatriarch())
-            patriarch.CreatePicture(New HSSFClientAnchor(dx1, dy1, dx2, dy2, c1, r1, c2, r2), pic)
+            patriarch.CreatePicture(New HSSFClientAnchor(dx1, dy1, dx2, dy2, c1, r1, c2, r2), pictureIndex)
         End Sub
 
         ' Turns a distance in points into a column (row) index plus the HSSF offset inside it
