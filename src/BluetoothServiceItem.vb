@@ -79,15 +79,12 @@ Public Class BluetoothServiceItem : Implements IEquatable(Of BluetoothServiceIte
 
         Dim result As New List(Of BluetoothServiceItem)
         For Each field As Reflection.FieldInfo In fields
-            Dim fieldValueObject As Object = field.GetValue(Nothing)
-            Dim fieldValue As Guid = CType(fieldValueObject, Guid)
+            Dim fieldValue As Guid = CType(field.GetValue(Nothing), Guid)
             If NullGuid(fieldValue) Then
                 '' Win7 Home Premium has this on SerialPort.  I think an initial deadlock
                 '' resulted eventually because it is a "null GUID".
             Else
-                Dim item As BluetoothServiceItem
-                item = New BluetoothServiceItem(fieldValue, field.Name)
-                result.Add(item)
+                result.Add(New BluetoothServiceItem(fieldValue, field.Name))
             End If
         Next
         Return result
@@ -102,12 +99,10 @@ Public Class BluetoothServiceItem : Implements IEquatable(Of BluetoothServiceIte
     ''' </summary>
     Private Shared Function NullGuid(ByVal uuid As Guid) As Boolean
         Dim bytes() As Byte = uuid.ToByteArray
-        Dim r As Boolean
-        r = (bytes(3) = 0) _
+        Return (bytes(3) = 0) _
             AndAlso (bytes(2) = 0) _
             AndAlso (bytes(1) = 0) _
             AndAlso (bytes(0) = 0)
-        Return r
     End Function
 
 End Class

@@ -19,7 +19,7 @@ Public Class CustomParameter
     End Sub
 
     Private Sub Help_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Help.Click
-        CustomParameterHelp.myLabel = ""
+        CustomParameterHelp.helpText = ""
         CustomParameterHelp.ShowDialog()
     End Sub
 End Class

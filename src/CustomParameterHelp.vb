@@ -1,20 +1,20 @@
 Public Class CustomParameterHelp
-    Public myLabel As String
+    Public helpText As String
 
     Private Painted As Boolean = False
 
     Private Sub CustomParameterHelp_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
-        ' A label left as Nothing also equals "" here, so callers that set no text get the
+        ' Help text left as Nothing also equals "" here, so callers that set no text get the
         ' parameter names from SensorInfo's first column, with spaces turned into underscores.
-        If myLabel = "" Then
+        If helpText = "" Then
             TextBox1.Text = "Available parameters are: " & vbCrLf
             For i = 0 To SensorInfo.ListView1.Items.Count - 1
                 TextBox1.Text &= SensorInfo.ListView1.Items(i).SubItems(0).Text.Replace(" ", "_")
                 TextBox1.Text &= vbCrLf
             Next
         Else
-            TextBox1.Text = myLabel
+            TextBox1.Text = helpText
         End If
 
     End Sub

@@ -39,14 +39,14 @@ Public Class DateTimeSet
         ' Row 0 of Main.ListView2 must hold month/day/year as its text and hour:minute:second in
         ' its second column; fewer parts throw IndexOutOfRangeException, which nothing here
         ' catches.
-        Dim DT() As String = Main.ListView2.Items.Item(0).Text.Split("/")
-        Dim TM() As String = Main.ListView2.Items.Item(0).SubItems(1).Text.Split(":")
-        Month.Text = DT(0)
-        Day.Text = DT(1)
-        Year.Text = DT(2)
-        Hour.Text = TM(0)
-        Minute.Text = TM(1)
-        Second.Text = TM(2)
+        Dim dateParts() As String = Main.ListView2.Items.Item(0).Text.Split("/")
+        Dim timeParts() As String = Main.ListView2.Items.Item(0).SubItems(1).Text.Split(":")
+        Month.Text = dateParts(0)
+        Day.Text = dateParts(1)
+        Year.Text = dateParts(2)
+        Hour.Text = timeParts(0)
+        Minute.Text = timeParts(1)
+        Second.Text = timeParts(2)
 
     End Sub
 
@@ -55,19 +55,19 @@ Public Class DateTimeSet
     ''' unpadded, e.g. 7 not 07.
     ''' </summary>
     Private Sub Sync_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Sync.Click
-        Dim X As DateTime = Now
-        Day.Text = X.Day.ToString
-        Month.Text = X.Month.ToString
-        Year.Text = X.Year.ToString
-        Hour.Text = X.Hour.ToString
-        Minute.Text = X.Minute.ToString
-        Second.Text = X.Second.ToString
-        myYear = X.Year.ToString
-        myMonth = X.Month.ToString
-        MyDay = X.Day.ToString
-        MyHour = X.Hour.ToString
-        MyMinute = X.Minute.ToString
-        MySecond = X.Second.ToString
+        Dim currentTime As DateTime = Now
+        Day.Text = currentTime.Day.ToString
+        Month.Text = currentTime.Month.ToString
+        Year.Text = currentTime.Year.ToString
+        Hour.Text = currentTime.Hour.ToString
+        Minute.Text = currentTime.Minute.ToString
+        Second.Text = currentTime.Second.ToString
+        myYear = currentTime.Year.ToString
+        myMonth = currentTime.Month.ToString
+        MyDay = currentTime.Day.ToString
+        MyHour = currentTime.Hour.ToString
+        MyMinute = currentTime.Minute.ToString
+        MySecond = currentTime.Second.ToString
         Me.DialogResult = Windows.Forms.DialogResult.Yes
         Me.Close()
     End Sub

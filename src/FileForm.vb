@@ -26,14 +26,12 @@ Public Class FileForm
   Public Sub AddToFileList(ByVal itemToAdd As ListViewItem)
     Try
       Try
-        Dim tmpitem As New ListViewItem
         ' A ListViewItem can belong to only one ListView at a time, so a clone is added.
-        tmpitem = itemToAdd.Clone
+        Dim tmpitem As ListViewItem = itemToAdd.Clone
 
         ListView1.Items.Add(tmpitem)
       Catch ex As Exception
-        Dim tmpitem As New ListViewItem
-        tmpitem = itemToAdd.Clone
+        Dim tmpitem As ListViewItem = itemToAdd.Clone
 
         ListView1.Items.Add(tmpitem)
       End Try
@@ -66,9 +64,9 @@ Public Class FileForm
 
   Private Sub SelectAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
     Try
-      For tlp As Int32 = 0 To ListView1.Items.Count - 1
+      For index As Int32 = 0 To ListView1.Items.Count - 1
 
-        ListView1.Items(tlp).Selected = True
+        ListView1.Items(index).Selected = True
       Next
       ListView1.Update()
       ListView1.Focus()
@@ -194,19 +192,19 @@ Public Class FileForm
   End Sub
 
   Public Sub ReselectFiles()
-    Dim tempArr As String()
-    Dim tempStr As String
-    Dim termCount As Integer
+    Dim fileNames As String()
+    Dim fileName As String
+    Dim row As Integer
 
     Try
       ' Rows whose text exactly matches one of the comma-separated names are selected. Any error
       ' is ignored.
-      tempArr = selectedFileNames.Split(","c)
+      fileNames = selectedFileNames.Split(","c)
 
-      For Each tempStr In tempArr
-        For termCount = 0 To ListView1.Items.Count - 1
-          If ListView1.Items.Item(termCount).Text = tempStr Then
-            ListView1.Items.Item(termCount).Selected = True
+      For Each fileName In fileNames
+        For row = 0 To ListView1.Items.Count - 1
+          If ListView1.Items.Item(row).Text = fileName Then
+            ListView1.Items.Item(row).Selected = True
           End If
         Next
         ListView1.Update()

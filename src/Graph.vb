@@ -17,14 +17,12 @@ Public Class Graph
         minHeight = 0
         Dim z As Integer
 
-        Dim j As Integer
-        Dim scaledSpacing, i1, scalePoint As Decimal
-        Dim i2 As Integer
-        Dim scalingFactor2 As Decimal = 0
+        Dim lastIndex As Integer
+        Dim scaledSpacing, xPos, prevPoint As Decimal
+        Dim pointIndex As Integer
+        Dim valueSpan As Decimal = 0
         'get max and min height
         Dim myPen As New Pen(Color.Black)       'Create a new pen.
-        Dim myPen2 As New Pen(Color.Green)       'Create a new pen.
-        Dim myPen3 As New Pen(Color.Red)       'Create a new pen.
         Dim myBrush1 As Brush = New SolidBrush(Color.White)
         myPen.Width = 2
         ' Horizontal pixels per point, e.g. 140 / 100 = 1.4.
@@ -47,14 +45,14 @@ Public Class Graph
         formGraphics.FillRectangle(myBrush1, GraphPicture1.Left, GraphPicture1.Top, GraphPicture1.Width, GraphPicture1.Height)
         ' Until the array is full, only indexes below currentStart hold readings.
         If Not Graphs.graphArrayFull Then
-            j = Graphs.currentStart - 1
+            lastIndex = Graphs.currentStart - 1
 
         Else
-            j = NUMOFPOINTS
+            lastIndex = NUMOFPOINTS
         End If
         ' With fewer than two readings nothing is drawn and the labels keep their old text.
-        If j > 0 Then
-            For z = 0 To j
+        If lastIndex > 0 Then
+            For z = 0 To lastIndex
                 curPoint = dataSet(z)
                 ' Widens the range so every point stays at least scalingFactor inside it.
                 If curPoint >= (maxHeight - scalingFactor) Then
@@ -64,53 +62,53 @@ Public Class Graph
                 End If
             Next
             ' Example: readings 10 to 12 with scalingFactor 1 give max 13, min 9 and a span of 4.
-            scalingFactor2 = maxHeight - minHeight
-            i1 = GraphPicture1.Left
+            valueSpan = maxHeight - minHeight
+            xPos = GraphPicture1.Left
 
             If Graphs.graphArrayFull Then
                 If Graphs.currentStart = 0 Then
-                    For i2 = 1 To NUMOFPOINTS
+                    For pointIndex = 1 To NUMOFPOINTS
                         ' The value becomes a fraction of the span, measured up from the bottom
                         ' edge. For example, 11 gives 0.5, so 117 - 44.5 - 1 = 71.5.
-                        scalePoint = ((dataSet(i2 - 1) - minHeight) / scalingFactor2)
-                        scalePoint = GraphPicture1.Bottom - (scalePoint * GraphPicture1.Height) - 1
-                        curPoint = ((dataSet(i2) - minHeight) / scalingFactor2)
+                        prevPoint = ((dataSet(pointIndex - 1) - minHeight) / valueSpan)
+                        prevPoint = GraphPicture1.Bottom - (prevPoint * GraphPicture1.Height) - 1
+                        curPoint = ((dataSet(pointIndex) - minHeight) / valueSpan)
                         curPoint = GraphPicture1.Bottom - (curPoint * GraphPicture1.Height) - 1
                         'Draws the line using the graph points calculated and sent here via dataset and points.
 
-                        formGraphics.DrawLine(myPen, CSng(i1), CSng(scalePoint), CSng(i1 + scaledSpacing), CSng(curPoint))
+                        formGraphics.DrawLine(myPen, CSng(xPos), CSng(prevPoint), CSng(xPos + scaledSpacing), CSng(curPoint))
                         ' X follows drawing order, not array index.
-                        i1 += scaledSpacing
-                    Next i2
+                        xPos += scaledSpacing
+                    Next pointIndex
                 Else
 
                     ' Draws the part from currentStart to the end first, and on to index 0. The loop
                     ' below continues from the array start, so the newest reading ends up on the right.
-                    For i2 = Graphs.currentStart + 1 To NUMOFPOINTS + 1
+                    For pointIndex = Graphs.currentStart + 1 To NUMOFPOINTS + 1
                         'counts through the array, using each datapoint as a (Y) location on the chart
 
-                        scalePoint = ((dataSet(i2 - 1) - minHeight) / scalingFactor2)
-                        scalePoint = GraphPicture1.Bottom - (scalePoint * GraphPicture1.Height) - 1
-                        curPoint = ((dataSet(i2 Mod (NUMOFPOINTS + 1)) - minHeight) / scalingFactor2)
+                        prevPoint = ((dataSet(pointIndex - 1) - minHeight) / valueSpan)
+                        prevPoint = GraphPicture1.Bottom - (prevPoint * GraphPicture1.Height) - 1
+                        curPoint = ((dataSet(pointIndex Mod (NUMOFPOINTS + 1)) - minHeight) / valueSpan)
                         curPoint = GraphPicture1.Bottom - (curPoint * GraphPicture1.Height) - 1
                         'Draws the line using the graph points calculated and sent here via dataset and points.
-                        formGraphics.DrawLine(myPen, CSng(i1), CSng(scalePoint), CSng(i1 + scaledSpacing), CSng(curPoint))
-                        i1 += scaledSpacing
-                    Next i2
+                        formGraphics.DrawLine(myPen, CSng(xPos), CSng(prevPoint), CSng(xPos + scaledSpacing), CSng(curPoint))
+                        xPos += scaledSpacing
+                    Next pointIndex
                 End If
             End If
-            For i2 = 0 To Graphs.currentStart - 2
+            For pointIndex = 0 To Graphs.currentStart - 2
 
-                scalePoint = ((dataSet(i2) - minHeight) / scalingFactor2)
-                scalePoint = GraphPicture1.Bottom - (scalePoint * GraphPicture1.Height) - 1
-                curPoint = ((dataSet(i2 + 1) - minHeight) / scalingFactor2)
+                prevPoint = ((dataSet(pointIndex) - minHeight) / valueSpan)
+                prevPoint = GraphPicture1.Bottom - (prevPoint * GraphPicture1.Height) - 1
+                curPoint = ((dataSet(pointIndex + 1) - minHeight) / valueSpan)
                 curPoint = GraphPicture1.Bottom - (curPoint * GraphPicture1.Height) - 1
                 'Draws the line using the graph points calculated and sent here via dataset and points.
 
-                formGraphics.DrawLine(myPen, CSng(i1), CSng(scalePoint), CSng(i1 + scaledSpacing), CSng(curPoint))
-                i1 += scaledSpacing
+                formGraphics.DrawLine(myPen, CSng(xPos), CSng(prevPoint), CSng(xPos + scaledSpacing), CSng(curPoint))
+                xPos += scaledSpacing
 
-            Next i2
+            Next pointIndex
             If Graphs.currentStart > 0 Then
                 GraphMaxLabel.Text = graphScale(maxHeight)
                 GraphCurLabel.Text = graphScale(dataSet(Graphs.currentStart - 1))
@@ -124,8 +122,6 @@ Public Class Graph
         End If
         formGraphics.Dispose()
         myPen.Dispose()
-        myPen2.Dispose()
-        myPen3.Dispose()
         myBrush1.Dispose()
     End Sub
 
@@ -140,23 +136,17 @@ Public Class Graph
                 scale *= 2
                 scale = Math.Round(scale)
                 scale /= 2
-                Dim dectofrac As Decimal = Math.Round(scale, 1)
-                Dim downtype As Decimal = dectofrac.ToString
-                Return downtype
+                Return Math.Round(scale, 1)
             ElseIf scale > 10 Then
                 scale *= 4
                 scale = Math.Round(scale)
                 scale /= 4
-                Dim dectofrac As Decimal = Math.Round(scale, 2)
-                Dim downtype As Decimal = dectofrac.ToString
-                Return downtype
+                Return Math.Round(scale, 2)
             Else
                 scale *= 8
                 scale = Math.Round(scale)
                 scale /= 8
-                Dim dectofrac As Decimal = Math.Round(scale, 3)
-                Dim downtype As Decimal = dectofrac.ToString
-                Return downtype
+                Return Math.Round(scale, 3)
             End If
         Else
             Return Math.Round(scale)

@@ -33,10 +33,10 @@ Public Class LoggingSetup
       If Not LogIntervalIsSeconds Then
         ' Seconds values never match a preset, so only minute or hour values are searched;
         ' children that are not radio buttons fail the cast and are skipped.
-        For Each outerRadio As Control In GroupBox1.Controls
+        For Each child As Control In GroupBox1.Controls
           Dim radio As RadioButton
           Try
-            radio = DirectCast(outerRadio, RadioButton)
+            radio = DirectCast(child, RadioButton)
           Catch ex As Exception
             Continue For
           End Try
@@ -89,12 +89,12 @@ Public Class LoggingSetup
 
     Try
       ' Text that does not parse or does not fit throws and is reported by the Catch.
-      Dim val As UShort = Convert.ToInt16(Interval)
+      Dim intervalValue As UShort = Convert.ToInt16(Interval)
       If RadioButtonCustom.Checked And (TextBox1.Text.IndexOfAny(CType("s", Char())) <> -1) And Not Main.canLogInSeconds Then
         MessageBox.Show("This manta version does not support seconds.")
         TextBox1.Focus()
         Exit Sub
-      ElseIf val <= 0 Then
+      ElseIf intervalValue <= 0 Then
         MessageBox.Show("The Logging Interval cannot be 0.")
         Exit Sub
       End If
@@ -110,8 +110,8 @@ Public Class LoggingSetup
       Exit Sub
     End Try
     Try
-      Dim val2 As UShort = Convert.ToInt16(WipeTimes)
-      If val2 <= 0 Then
+      Dim wipeCount As UShort = Convert.ToInt16(WipeTimes)
+      If wipeCount <= 0 Then
         MessageBox.Show("The Number of Wipes cannot be 0.")
         Exit Sub
       End If
@@ -128,7 +128,6 @@ Public Class LoggingSetup
         MessageBox.Show("The Log file name cannot contain /\?><,*&^%$#@!| or spaces.")
         Exit Sub
       End If
-      Exit Try
     Catch ex As Exception
       MessageBox.Show("The Log file name is not valid.")
       Exit Sub

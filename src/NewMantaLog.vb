@@ -22,20 +22,15 @@ Public Class NewMantaLog
             Try
                 ' Creates a new list view item from the
                 ' list view item passed to the function.
-                Dim lvi As New ListViewItem
-
-
                 ' A clone is added because a ListViewItem can belong to only one ListView at a
                 ' time.
-                lvi = itemToAdd.Clone
+                Dim lvi As ListViewItem = itemToAdd.Clone
                 ListView1.Items.Add(lvi)
 
 
             Catch ex As Exception
-                Dim filedetCloneartista As New ListViewItem
-
-                filedetCloneartista = itemToAdd.Clone
-                ListView1.Items.Add(filedetCloneartista)
+                Dim itemClone As ListViewItem = itemToAdd.Clone
+                ListView1.Items.Add(itemClone)
             End Try
 
         Catch ex As Exception
@@ -51,23 +46,22 @@ Public Class NewMantaLog
         Try
             ' Char() delimiters - parameter(s) are delimiting characters.
             ' Method returns file name and size as a string array of 2 elements           
-            Dim delim As Char = Main.DATADELIMITER
             Dim separateFiledetails() As String
 
             ' A line with fewer than two fields throws at the index below, and the catch then
             ' clears the list and asks the device for "dir" again. Extra fields are ignored.
-            separateFiledetails = filedetailsToAdd.Split(delim)
+            separateFiledetails = filedetailsToAdd.Split(Main.DATADELIMITER)
 
 
-            Dim filedetArtista As ListViewItem
+            Dim fileItem As ListViewItem
             Dim filedetailsArray(1) As String
 
             filedetailsArray(0) = separateFiledetails(0) ' filename
             filedetailsArray(1) = separateFiledetails(1) ' size
 
 
-            filedetArtista = New ListViewItem(filedetailsArray)
-            ListView1.Items.Add(filedetArtista)
+            fileItem = New ListViewItem(filedetailsArray)
+            ListView1.Items.Add(fileItem)
 
 
         Catch ex As Exception
@@ -108,7 +102,7 @@ Public Class NewMantaLog
                 TextBox1.Text &= ".log"
             End If
 
-            Dim filedetCloneartista As ListViewItem
+            Dim newFileItem As ListViewItem
             Dim filedetailsArray(3) As String
 
             filedetailsArray(0) = TextBox1.Text
@@ -117,10 +111,10 @@ Public Class NewMantaLog
 
             filedetailsArray(2) = "log"
             ' Date is month-day-two-digit-year with no zero padding.
-            Dim temp As String() = {Month(Now).ToString, "-", DateAndTime.Day(Now).ToString, "-", Year(Now).ToString.Substring(2)}
-            filedetailsArray(3) = String.Concat(temp)
+            Dim dateParts As String() = {Month(Now).ToString, "-", DateAndTime.Day(Now).ToString, "-", Year(Now).ToString.Substring(2)}
+            filedetailsArray(3) = String.Concat(dateParts)
 
-            filedetCloneartista = New ListViewItem(filedetailsArray)
+            newFileItem = New ListViewItem(filedetailsArray)
 
 
             ' De-select all of the items, in the event it's anything other than this new file
@@ -129,11 +123,11 @@ Public Class NewMantaLog
                 ListView1.Items.Item(count).Selected = False
             Next
 
-            ListView1.Items.Add(filedetCloneartista)
+            ListView1.Items.Add(newFileItem)
             ' chosenFile gets the name with the ".log" ending already added.
-            chosenFile = filedetCloneartista.Text
+            chosenFile = newFileItem.Text
             ListView1.Update()
-            filedetCloneartista.Selected = True
+            newFileItem.Selected = True
             ListView1.Focus()
 
             ' Only the part before "|" is sent now, so "dive1.log" sends "log -on -f dive1.log";

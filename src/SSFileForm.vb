@@ -21,16 +21,14 @@ Public Class SSFileForm
     ''' <summary>
     ''' The list gets a clone of the item, because one ListViewItem cannot belong to two ListViews.
     ''' </summary>
-    Public Sub AddToFileList(ByVal itemToAdd As System.Windows.Forms.ListViewItem)
+    Public Sub AddToFileList(ByVal itemToAdd As ListViewItem)
 
         Try
             Try
-                Dim newLV As New System.Windows.Forms.ListViewItem
-                newLV = itemToAdd.Clone
+                Dim newLV As ListViewItem = itemToAdd.Clone
                 Me.ListView1.Items.Add(newLV)
             Catch ex1 As Exception
-                Dim newLV As New System.Windows.Forms.ListViewItem()
-                newLV = itemToAdd.Clone()
+                Dim newLV As ListViewItem = itemToAdd.Clone()
                 Me.ListView1.Items.Add(newLV)
             End Try
         Catch ex As Exception
@@ -45,9 +43,9 @@ Public Class SSFileForm
                 ' The first field becomes the file name and the second fills the second column. If
                 ' fewer than two fields arrive, the error is logged, "dir" is resent to the
                 ' instrument and the list is emptied.
-                Dim teststringarray() As String = filedetailsToAdd.Split(Main.DATADELIMITER)
+                Dim fileDetails() As String = filedetailsToAdd.Split(Main.DATADELIMITER)
 
-                Dim lvi As New System.Windows.Forms.ListViewItem(New String() {teststringarray(0), teststringarray(1)})
+                Dim lvi As New ListViewItem(New String() {fileDetails(0), fileDetails(1)})
 
                 Me.ListView1.Items.Add(lvi)
             Catch ex As Exception
@@ -177,8 +175,8 @@ Public Class SSFileForm
 
     Private Sub ViewLocation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles Button3.Click
         Dim j As Integer
-        Dim SR As System.IO.StreamReader
-        Dim Name As String
+        Dim reader As System.IO.StreamReader
+        Dim fileName As String
         Dim fileStringContents As String
         Dim lv As ListViewItem
 
@@ -190,22 +188,22 @@ Public Class SSFileForm
             fileStringContents = ""
             For Each j In Me.ListView1.SelectedIndices
                 lv = Me.ListView1.Items(j)
-                Name = lv.Text
+                fileName = lv.Text
                 ' An empty name skips reading and keeps the previous contents.
-                If Name.Length > 0 Then
-                    SR = New System.IO.StreamReader(Name)
-                    fileStringContents = SR.ReadToEnd
+                If fileName.Length > 0 Then
+                    reader = New System.IO.StreamReader(fileName)
+                    fileStringContents = reader.ReadToEnd
                     fileStringContents = fileStringContents.Replace(vbLf, "")
-                    SR.Close()
+                    reader.Close()
 
                 End If
 
                 viewFile.Visible = True
 
-                If Name.IndexOf("\") <> -1 Then
-                    viewFile.Text = Name.Substring(Name.LastIndexOf("\") + 1)
+                If fileName.IndexOf("\") <> -1 Then
+                    viewFile.Text = fileName.Substring(fileName.LastIndexOf("\") + 1)
                 Else
-                    viewFile.Text = Name
+                    viewFile.Text = fileName
                 End If
 
                 ' Text up to and including the first carriage return is dropped. If there is no

@@ -1,9 +1,9 @@
 Public Class ScrollSetup
     Dim Painted As Boolean
     Public Interval As String
-    Public tempInterval As String
+    Public pendingInterval As String
     Private Sub OK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK.Click
-        Interval = tempInterval
+        Interval = pendingInterval
         Me.DialogResult = DialogResult.OK
         Me.Close()
     End Sub
@@ -26,23 +26,21 @@ Public Class ScrollSetup
         Dim pressedButton As RadioButton = CType(sender, RadioButton)
         If pressedButton.Name.Length = 0 Then
             ' The cast skips Label1 and TextBox1. A match needs Interval to equal a button's Text
-            ' exactly. Checking it re-enters this handler, which sets tempInterval.
+            ' exactly. Checking it re-enters this handler, which sets pendingInterval.
             For Each ctrl As Control In GroupBox1.Controls
                 Dim radio As RadioButton
-                Dim exp As Exception
                 Try
                     radio = CType(ctrl, RadioButton)
-                Catch exp
-                    GoTo ControlNotRadioButton
+                Catch ex As Exception
+                    Continue For
                 End Try
                 If radio.Text = Interval Then
                     radio.Checked = True
                     Exit Sub
                 End If
-ControlNotRadioButton:
             Next
             ' Set before checking Custom, because the Custom branch copies TextBox1.Text into
-            ' tempInterval.
+            ' pendingInterval.
             TextBox1.Text = Interval
             RadioButtonCustom.Checked = True
         Else
@@ -50,11 +48,11 @@ ControlNotRadioButton:
             If pressedButton.Checked Then
                 pressedButton.Focus()
                 If pressedButton.Equals(RadioButtonCustom) Then
-                    tempInterval = TextBox1.Text
+                    pendingInterval = TextBox1.Text
                     TextBox1.Enabled = True
                     TextBox1.Focus()
                 Else
-                    tempInterval = pressedButton.Text
+                    pendingInterval = pressedButton.Text
                     TextBox1.Enabled = False
                 End If
             End If
@@ -65,7 +63,7 @@ ControlNotRadioButton:
     Private Sub TextBox1_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TextBox1.TextChanged
         ' While a preset is selected, typing never replaces its value.
         If TextBox1.Enabled Then
-            tempInterval = TextBox1.Text
+            pendingInterval = TextBox1.Text
         End If
     End Sub
 

@@ -40,7 +40,7 @@ Public Class SensorInfo
     Public Sub AddToParamSensorTable(ByVal infoToAdd As String)
 
         Try
-            Dim sensorDATA(), identifier() As String
+            Dim sensorDATA(), words() As String
             ' Comma-bearing input keeps fields 0 and 2 of the DATADELIMITER split; otherwise the
             ' first two space-separated words are kept, so "A B" appends "A,B,".
             If InStr(infoToAdd, ",") Then
@@ -48,12 +48,12 @@ Public Class SensorInfo
                 sensorDATA = infoToAdd.Split(Main.DATADELIMITER)
                 ' Both fields are read before the append, so input with too few fields throws and
                 ' leaves the table unchanged.
-                paramSensorTable += sensorDATA((0)) + "," + sensorDATA((2)) + ","
+                paramSensorTable += sensorDATA(0) + "," + sensorDATA(2) + ","
 
             Else
 
-                identifier = infoToAdd.Split(" ")
-                paramSensorTable += identifier(0) + "," + identifier(1) + ","
+                words = infoToAdd.Split(" ")
+                paramSensorTable += words(0) + "," + words(1) + ","
 
             End If
             Exit Sub
@@ -94,17 +94,16 @@ Public Class SensorInfo
             ' The first entry containing ">" ends the list; without one, indexing runs past the
             ' end and the outer Catch resets the dialog.
             While Main.params(paramsIndex).IndexOf(">") = -1
-                Dim aryident(), toProc As String
+                Dim paramFields() As String
                 i = 0
-                toProc = Main.params(paramsIndex)
-                aryident = toProc.Split(",")
-                aryident(0) = aryident(0).Trim()
+                paramFields = Main.params(paramsIndex).Split(",")
+                paramFields(0) = paramFields(0).Trim()
                 match = ""
                 ' Even indices are names and odd indices are sensors, so i steps by 2.
                 While i < localParams.Length
                     localParams(i) = localParams(i).Trim()
                     ' Underscores in Main.params stand for the spaces in table names.
-                    If aryident(0) = localParams(i).Replace(" ", "_") Then
+                    If paramFields(0) = localParams(i).Replace(" ", "_") Then
                         ' match becomes "name,sensor"; the parts before and after the comma are
                         ' used below.
                         match = (localParams(i) & "," & localParams(i + 1))
@@ -231,8 +230,6 @@ Public Class SensorInfo
                 firstLoad = False
 
             End If
-            Dim i As Integer
-            i = 0
 
         Catch ex As Exception
             Main.HandleError(ex.Message, ex, Main.LOGASEVENT)
