@@ -10,7 +10,7 @@ set -e
 cd "$(dirname "$0")/.."
 ROOT=$PWD
 DIR=${MANTA_DIR:-/tmp/manta}
-INST=$ROOT/stubs/Instrument/bin/Debug/net48/Instrument.exe
+INSTRUMENT_EXE=$ROOT/stubs/Instrument/bin/Debug/net48/Instrument.exe
 mkdir -p stubs/bin "$DIR"
 gcc -shared -fPIC -o stubs/bin/ptyioctl.so stubs/ptyioctl.c -ldl
 dotnet build -nologo -v q stubs/Instrument/Instrument.vbproj
@@ -19,10 +19,10 @@ dotnet build -nologo -v q src/Manta2ControlSoftware.vbproj
 rm -f "$DIR/INST" "$DIR/COM7"
 socat pty,raw,echo=0,link="$DIR/INST" pty,raw,echo=0,link="$DIR/COM7" &
 SOCAT=$!
-trap 'kill $STANDIN $SOCAT 2>/dev/null; mono "$INST" --unregister; rm -f "$DIR/INST" "$DIR/COM7"' EXIT
+trap 'kill $STANDIN $SOCAT 2>/dev/null; mono "$INSTRUMENT_EXE" --unregister; rm -f "$DIR/INST" "$DIR/COM7"' EXIT
 for _ in $(seq 50); do [ -e "$DIR/COM7" ] && break; sleep 0.1; done
-mono "$INST" --register "$DIR/COM7"
-mono "$INST" "$DIR/INST" > "$DIR/instrument.log" 2>&1 &
+mono "$INSTRUMENT_EXE" --register "$DIR/COM7"
+mono "$INSTRUMENT_EXE" "$DIR/INST" > "$DIR/instrument.log" 2>&1 &
 STANDIN=$!
 
 RUN=()

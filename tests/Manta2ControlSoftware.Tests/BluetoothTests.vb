@@ -18,11 +18,11 @@ Public Class BluetoothTests
         Dim text = Ui.MessageText(box)
         Ui.Run(Sub() box.Close())
         Dim service = Ui.Run(Function() DirectCast(discovery.ComboBox1.SelectedItem, BluetoothServiceItem).Uuid)
-        Dim services = Ui.Run(Function() discovery.ComboBox1.Items.Count)
+        Dim serviceCount = Ui.Run(Function() discovery.ComboBox1.Items.Count)
         Ui.Run(Sub() discovery.Close())
         Assert.Equal("No Bluetooth radio found.", text)
         Assert.Equal(BluetoothService.SerialPort, service)
-        Assert.Equal(BluetoothServiceItem.GetWellKnownServices().Count, services)
+        Assert.Equal(BluetoothServiceItem.GetWellKnownServices().Count, serviceCount)
     End Sub
 
     <Fact>

@@ -203,7 +203,7 @@ Public Class CheckoutSheetTests
         Assert.EndsWith("|< exit|< pt 5|< se 0|< sn TB-0999|< cf w|< exit|< exit|", sent)
         Assert.DoesNotContain("< pt 6|", sent)
         Assert.Equal("SO-9", setup.GetRow(0).GetCell(26).StringCellValue)
-        Dim rows = Enumerable.Range(10, 5).Select(Function(r) setup.GetRow(r).GetCell(26).StringCellValue).ToArray()
+        Dim rows = Enumerable.Range(NewMantaSetup.FieldNames.DepthSN - 1, 5).Select(Function(r) setup.GetRow(r).GetCell(26).StringCellValue).ToArray()
         Assert.Equal({"DP-0777", "H-12", "C-34", "HDO-0555", "TB-0999"}, rows) ' DepthSN to TurbSN
         Assert.Equal("CD-0888", setup.GetRow(NewMantaSetup.FieldNames.CDOMSN - 1).GetCell(26).StringCellValue)
         Assert.Equal(1, CType(setup.DrawingPatriarch, HSSFPatriarch).Children.Count)

@@ -3,8 +3,8 @@ Imports System.Threading
 Imports Xunit
 
 ''' <summary>
-''' The jobs of "Build, start and connect": connection, live readings, link loss, auto-search,
-''' scroll interval, logging, circulator/wiper/clear screen, graphs and settings.
+''' Connection, live readings, link loss, auto-search, scroll interval, logging,
+''' circulator/wiper/clear screen, graphs and settings.
 ''' </summary>
 <Collection("Program")>
 Public Class ConnectionTests
@@ -122,15 +122,15 @@ Public Class ConnectionTests
 
         ' The custom box takes a number on Return, which its open menu handles as a dialog key and the
         ' box then gets as KeyUp; text that is not a number changes nothing. A click in the box empties it.
-        Dim instance = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
+        Dim nonPublicInstance = Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance
         Dim typeAndReturn = Sub(text As String)
                                 Main().FileToolStripMenuItem.ShowDropDown()
                                 Main().ScrollIntervalToolStripMenuItem.ShowDropDown()
                                 Main().ScrollIntervalCustom.ShowDropDown()
                                 Main().CustomScroll.Select()
                                 Main().CustomScroll.Text = text
-                                GetType(ToolStripDropDown).GetMethod("ProcessDialogKey", instance).Invoke(Main().ScrollIntervalCustom.DropDown, {Keys.Enter})
-                                GetType(Control).GetMethod("OnKeyUp", instance).Invoke(Main().CustomScroll.TextBox, {New KeyEventArgs(Keys.Enter)})
+                                GetType(ToolStripDropDown).GetMethod("ProcessDialogKey", nonPublicInstance).Invoke(Main().ScrollIntervalCustom.DropDown, {Keys.Enter})
+                                GetType(Control).GetMethod("OnKeyUp", nonPublicInstance).Invoke(Main().CustomScroll.TextBox, {New KeyEventArgs(Keys.Enter)})
                             End Sub
         Ui.Run(Sub()
                    typeAndReturn("abc")
@@ -139,7 +139,7 @@ Public Class ConnectionTests
                    Assert.Equal(3, CInt(Main().savedSettings.ScrollInterval))
                    Assert.Equal("3 seconds", Main().CustomScroll.Text)
                    Assert.True(Main().ScrollIntervalCustom.Checked)
-                   GetType(Control).GetMethod("OnClick", instance).Invoke(Main().CustomScroll.TextBox, {EventArgs.Empty})
+                   GetType(Control).GetMethod("OnClick", nonPublicInstance).Invoke(Main().CustomScroll.TextBox, {EventArgs.Empty})
                    Assert.Equal("", Main().CustomScroll.Text)
                End Sub)
         Assert.True(Ui.WaitFor(Function() program.ReceivedSince(mark).Contains("< scroll -on -t 3"), 5))

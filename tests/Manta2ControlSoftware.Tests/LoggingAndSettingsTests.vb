@@ -20,9 +20,9 @@ Public Class LoggingAndSettingsTests
         End Get
     End Property
 
-    ''' <summary>Starts a menu job (it may open modal windows) once the last one has returned.</summary>
+    ''' <summary>Starts a menu action (it may open modal windows) once the last one has returned.</summary>
     Shared Sub Start(item As ToolStripItem)
-        Assert.True(Ui.WaitFor(Function() Not running), "the last job still runs")
+        Assert.True(Ui.WaitFor(Function() Not running), "the last menu action still runs")
         running = True
         Ui.Post(Sub()
                     Try
@@ -90,12 +90,12 @@ Public Class LoggingAndSettingsTests
         Ui.Post(Sub() d.OK.PerformClick())
         Assert.Equal(": The Logging Interval cannot be 0.", Answer())
         ' A preset picked after seconds were typed in the custom box is taken, where seconds are not.
-        Dim seconds = Ui.Run(Function() M.canLogInSeconds)
+        Dim keptCanLogInSeconds = Ui.Run(Function() M.canLogInSeconds)
         Ui.Run(Sub() M.canLogInSeconds = False)
         Enter(d.RadioButton5min, d.TextBox1, "30s", d.TextBox2, "")
         Ui.Post(Sub() d.OK.PerformClick())
         Assert.Equal(": The Log file name cannot be empty.", Answer())
-        Ui.Run(Sub() M.canLogInSeconds = seconds)
+        Ui.Run(Sub() M.canLogInSeconds = keptCanLogInSeconds)
         Assert.True(Ui.Run(Function() d.Visible))
         Enter(d.Cancel)
         SetLogging(Function(s) s.RadioButton5min, "t4.log", "5 min")
